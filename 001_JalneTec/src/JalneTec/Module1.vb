@@ -25,6 +25,9 @@ Module Module1
     Public loginID As String
     Public currentUser As user
     Public systemLicense As String
+    ' Field separators of MivirexSystem.txt and Preselections.txt.
+    Public Const vbRecordSeparator As String = ChrW(30)
+    Public Const vbUnitSeparator As String = ChrW(31)
     Public TripleDes As New TripleDESCryptoServiceProvider
     Public Function TruncateHash(ByVal key As String, ByVal length As Integer) As Byte()
         Dim sha1 As New SHA1CryptoServiceProvider

@@ -1,4 +1,4 @@
-Namespace inference
+Namespace Global.inference
 <System.Runtime.InteropServices.ComVisible(True)> _
 Public Class Classes
 

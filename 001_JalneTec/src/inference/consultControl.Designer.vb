@@ -1,5 +1,5 @@
 Imports System.Windows.Forms
-Namespace inference
+Namespace Global.inference
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 <System.Runtime.InteropServices.ComVisible(True)> _
 Partial Class consultControl

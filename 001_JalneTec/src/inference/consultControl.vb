@@ -3,7 +3,7 @@ Imports System.IO
 
 Imports System.Windows.Forms
 Imports System.Collections.Generic
-Namespace inference
+Namespace Global.inference
 Public Class consultControl
     Dim displayedQuestions As New ListBox
     Dim elabTextBox As TextBox

@@ -1,4 +1,4 @@
-Namespace inference
+Namespace Global.inference
 Module formRPNModule
     Public Function findMemberShip(ByRef formulax As Classes.formula) As Single
         Dim index As Integer
