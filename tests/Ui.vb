@@ -33,6 +33,23 @@ Module Ui
         Next
     End Sub
 
+    ''' <summary>
+    ''' Starts the program as My.MyApplication does, with these command-line arguments, on fresh
+    ''' default forms, and answers No to the evaluation question.
+    ''' </summary>
+    Public Function Start(ByVal ParamArray args() As String) As JalneTec.topForm
+        GetType(Microsoft.VisualBasic.ApplicationServices.ConsoleApplicationBase).GetProperty("InternalCommandLine", BindingFlags.NonPublic Or BindingFlags.Instance) _
+            .SetValue(My.MyProject.Application, New System.Collections.ObjectModel.ReadOnlyCollection(Of String)(args))
+        My.MyProject.Forms.topForm = Nothing
+        My.MyProject.Forms.loginForm = Nothing
+        My.MyProject.Forms.startInferenceForm = Nothing
+        Watch(DialogResult.No)
+        Dim top As JalneTec.topForm = My.MyProject.Forms.topForm
+        top.Show()
+        Pump()
+        Return top
+    End Function
+
     ''' <summary>Lets the form's events run.</summary>
     Public Sub Pump()
         For i As Integer = 1 To 5

@@ -245,10 +245,10 @@ Imports System.Text
         Dim decryptedText As String
         On Error GoTo 888
         rulesFileName = _ruleFileName
-        If systemText = "<EVALUATION_CODE>" Then
+        If systemText = "ges!learn#06" Then
             evaluationCopy = True
         Else
-            If systemText = "<FULL_LICENSE_CODE>" Then
+            If systemText = "ges!learn#28" Then
                 evaluationCopy = False
             Else
                 decryptedText = decrypt(systemText)

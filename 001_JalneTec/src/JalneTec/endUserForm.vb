@@ -1,7 +1,7 @@
 Imports System.Reflection
 Namespace JalneTec
 ''' <summary>
-''' Lists the extra end users (not MIVIREX or GIRISADMIN) and keeps UserList and the on-screen rows in
+''' Lists the extra end users (not MIVIREX or MIVIREXADMIN) and keeps UserList and the on-screen rows in
 ''' step; files are written only by Save and Exit.
 ''' </summary>
 Public Class endUserForm
@@ -15,7 +15,7 @@ Public Class endUserForm
         For i = 0 To UserList.Items.Count - 1
             Dim t As user = UserList.Items(i)
             ' The two default accounts are hidden here whatever their letter case.
-            If UCase(t.loginID) <> "MIVIREX" And UCase(t.loginID) <> "GIRISADMIN" Then
+            If UCase(t.loginID) <> "MIVIREX" And UCase(t.loginID) <> "MIVIREXADMIN" Then
                 ' Rows are read back by splitting on "|" and trimming, so the field order here
                 ' must match editButton_Click and enterButton_Click.
                 endUserList.Items.Add(t.loginID & " | " & _

@@ -17,7 +17,6 @@ Public Class loginForm
                     sKnowledgeFile = Application.StartupPath + "\" + sCmdFile
                 End If
                 If System.IO.File.Exists(sKnowledgeFile) Then
-                    loginIDCombo.SelectedIndex = 0
                 Else
                     MsgBox("File: " + sKnowledgeFile + " not found.")
                     sKnowledgeFile = ""
@@ -168,7 +167,7 @@ Public Class loginForm
             Return False
         End If
         currentUser = UserList.Items(idx)
-        If UCase(loginIDCombo.Text) = "GIRISADMIN" Then
+        If UCase(loginIDCombo.Text) = "MIVIREXADMIN" Then
             userType = 1
         Else
             userType = 0

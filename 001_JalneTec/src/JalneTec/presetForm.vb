@@ -15,7 +15,7 @@ Public Class presetForm
         For i As Integer = 0 To UserList.Items.Count - 1
             Dim oneUser As user = UserList.Items(i)
             ' The administrator account is excluded whatever its letter case.
-            If UCase(oneUser.loginID) <> "GIRISADMIN" Then
+            If UCase(oneUser.loginID) <> "MIVIREXADMIN" Then
                 endUserCombo.Items.Add(oneUser.loginID)
             End If
         Next

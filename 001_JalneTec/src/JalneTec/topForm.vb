@@ -12,6 +12,9 @@ Public Class topForm
         Me.Width = 800
         Me.Height = 600
         Me.StartPosition = FormStartPosition.CenterScreen
+        ' Grows where the runtime's font scaling makes a child larger than 800 x 600.
+        Me.AutoSize = True
+        Me.AutoSizeMode = AutoSizeMode.GrowOnly
     End Sub
 
     Private Sub topForm_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
