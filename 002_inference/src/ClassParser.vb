@@ -651,7 +651,7 @@ L0:
                         ' in one formula only once.
                         atbl = attributeTable.Item(UCase(formula.variableList.Items(N2).ToString))
                         If atbl Is Nothing Then
-                            atbl = New Classes.attribute(formula.variableList.Items(N2), 3, 0)
+                            atbl = New Classes.attribute(formula.variableList.Items(N2), "", 3)
                             attributeTable.Add(UCase(atbl.name), atbl)
                         End If
 

@@ -183,7 +183,7 @@ Module DisplayModule
                 displayObject.multiline = True
                 displayObject.readOnly = True
                 displayObject.backcolor = System.Drawing.Color.FromArgb(color1)
-                displayObject.forecolor = System.Drawing.Color.FromArgb(&H80FF&)
+                displayObject.forecolor = System.Drawing.Color.FromArgb(255, System.Drawing.Color.FromArgb(&H80FF&))
                 displayObject.borderStyle = 0
                 displayObject.wordwrap = False
 

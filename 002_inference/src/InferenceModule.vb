@@ -209,7 +209,7 @@ errorHandler:
             ' Derived attributes carry displayObjectType -99, set by checkFormula and
             ' addConclusion. Only those lose their values here, so answered attributes keep
             ' theirs.
-            If attributey.displayObjectType < 0 Then
+            If attributey.displayObjectType = -99 Then
                 attributey.values.Clear()
                 attributey.assignedCNFs.Clear()
                 attributey.sources.Clear()
@@ -439,7 +439,7 @@ errorHandler:
 
             attributey = CType(attributeTable(UCase(formulax.resultName)), attribute)
             If attributey Is Nothing Then			'Attribute is not in the attribute Table
-                attributey = New attribute(formulax.resultName, CType(1, String), 0)
+                attributey = New attribute(formulax.resultName, "", 1)
                 attributeTable.Add(UCase(attributey.name), attributey)
             End If
 

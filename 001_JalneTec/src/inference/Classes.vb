@@ -172,16 +172,9 @@ Public Class Classes
                     ' -99 marks an attribute the system fills itself, so it is never asked.
                     aVariable.displayObjectType = -99   'don't ask, the system will send it through formula
                     aVariable.valueType = anink.number
-                    aVariable.rlist.Add(ruleNumber)
                     attributeTable.Add(UCase(aVariable.name), aVariable)
                 Else
                     aVariable.displayObjectType = -99
-                    ' rlist always starts with a -1 entry, so the last element always exists.
-                    ' Adding only larger rule numbers keeps the list rising and free of repeats
-                    ' when rules are read in order.
-                    If (aVariable.rlist(aVariable.rlist.Count - 1) < ruleNumber) Then
-                        aVariable.rlist.Add(ruleNumber)
-                    End If
                 End If
                 start = InStr(ifString, "{")
             End While
@@ -376,7 +369,7 @@ L1:
                     i = InStr(attributeValue, ",")
                     aVariable = attributeTable(UCase(Trim(Mid(attributeValue, 2, i - 2))))
                     If aVariable Is Nothing Then
-                        aVariable = New attribute(Trim(Mid(attributeValue, 2, i - 2)), anink.number)
+                        aVariable = New attribute(Trim(Mid(attributeValue, 2, i - 2)), "", anink.number)
                         attributeTable.Add(UCase(aVariable.name), aVariable)
                     End If
                 Else
@@ -384,7 +377,7 @@ L1:
                     ' it in the table.
                     aVariable = attributeTable(UCase(Mid(attributeValue, 2)))
                     If aVariable Is Nothing Then
-                        aVariable = New attribute(Mid(attributeValue, 2), anink.number)
+                        aVariable = New attribute(Mid(attributeValue, 2), "", anink.number)
                         attributeTable.Add(UCase(aVariable.name), aVariable)
                     End If
                 End If
@@ -852,7 +845,7 @@ L0:
             Dim returnAttribute As attribute
             Dim i As Integer
 
-            returnAttribute = New attribute(name, valueType)
+            returnAttribute = New attribute(name, "", valueType)
             ' values, assignedCNFs and sources are copied by the same index, so the other two
             ' lists must be at least as long as values.
             For i = 0 To values.Count - 1

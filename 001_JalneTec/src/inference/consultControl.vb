@@ -816,10 +816,10 @@ ERR_:
                         If attribute Is Nothing Then
 
                             displayedQuestions.Items.Add(New Classes.attribute(displayedQ.Items(k), _
-                                                                    3, 0))
+                                                                    "", 3))
                             haveNewQuestion = True
 
-                            attribute = New Classes.attribute(displayedQ.Items(k), 3, 0)
+                            attribute = New Classes.attribute(displayedQ.Items(k), "", 3)
 
                             attributeTable.Add(UCase(attribute.name), attribute)
                         Else
@@ -986,7 +986,7 @@ ERR_:
 
                         If attribute Is Nothing Then
 
-                            attribute = New Classes.attribute(tem, 3, 0)
+                            attribute = New Classes.attribute(tem, "", 3)
 
                             attributeTable.Add(UCase(attribute.name), attribute)
                         End If
@@ -1047,8 +1047,8 @@ ERR_:
                             attributeTable.Item(UCase(displayedQ.Items(i)))
                 If attribute Is Nothing Then
                     displayedQuestions.Items.Add(New Classes.attribute(displayedQ.Items(i), _
-                                                            3, 0))
-                    attributeTable.Add(UCase(displayedQ.Items(i)), New Classes.attribute(displayedQ.Items(i), 3, 0))
+                                                            "", 3))
+                    attributeTable.Add(UCase(displayedQ.Items(i)), New Classes.attribute(displayedQ.Items(i), "", 3))
                 Else
                     ' A non-negative displayObjectType marks an attribute that can be asked. A
                     ' negative type means it has to be derived.

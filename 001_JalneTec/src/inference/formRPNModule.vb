@@ -12,11 +12,11 @@ Module formRPNModule
 
         'need to get variablex from answer list and in same Case from facts(text)
         index = answers.FindStringExact(formulax.variableList.Items(0))
-        If index > 0 Then
+        If index >= 0 Then
             variablex = answers.Items(index).values(0)
         Else
             index = facts.FindStringExact(formulax.variableList.Items(0))
-            If index > 0 Then
+            If index >= 0 Then
                 variablex = facts.Items(index).values(0)
             End If
         End If
@@ -61,11 +61,11 @@ Module formRPNModule
         For index1 As Integer = 0 To formulax.variableList.Items.Count - 1
             'need to get variablex from answer list and in same Case from facts(text)
             index = answers.FindStringExact(formulax.variableList.Items(index1))
-            If index > 0 Then
+            If index >= 0 Then
                 variablex = answers.Items(index).values(0)
             Else
                 index = facts.FindStringExact(formulax.variableList.Items(index1))
-                If index > 0 Then
+                If index >= 0 Then
                     variablex = facts.Items(index).values(0)
                 End If
             End If
