@@ -11,6 +11,7 @@ Module Ui
     Public Answer As DialogResult = DialogResult.No
     Public OnDialog As Action(Of Form)
     Private WithEvents watcher As Timer
+    Private handed As New HashSet(Of Form)
 
     Public Sub Watch(Optional ByVal reply As DialogResult = DialogResult.No, Optional ByVal dialog As Action(Of Form) = Nothing)
         If watcher IsNot Nothing Then watcher.Dispose()
@@ -27,8 +28,9 @@ Module Ui
             If f.GetType().Name = "MessageBoxForm" Then
                 Messages.Add(CStr(f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f)))
                 f.DialogResult = Answer
-            ElseIf OnDialog IsNot Nothing Then
-                OnDialog(f)
+            ElseIf OnDialog IsNot Nothing AndAlso handed.Add(f) Then
+                Dim dialog = OnDialog
+                f.BeginInvoke(Sub() dialog(f))
             End If
         Next
     End Sub
@@ -54,6 +56,52 @@ Module Ui
     Public Sub Pump()
         For i As Integer = 1 To 5
             Application.DoEvents()
+        Next
+    End Sub
+End Module
+
+''' <summary>Runs knowledge bases through the engine and its consult view, as the program joins them.</summary>
+Module Kb
+    Public ReadOnly Example As String = Application.StartupPath & "\MivirexFiles\plants.grules"
+
+    ''' <summary>An engine on a shown form with these rules loaded into consult (evaluation copy).</summary>
+    Public Function Load(ByVal rules As String) As inference.engine
+        Dim inf As New inference.engine
+        Dim host As New Form
+        host.Controls.Add(inf)
+        host.Show()
+        inf.setPcversion(True)
+        inf.setRules("ges!learn#06", "test", True, rules, Path.Combine(Application.StartupPath, "test.grules"))
+        inf.changeMode(1, 1)
+        Ui.Pump()
+        Return inf
+    End Function
+
+    ''' <summary>Starts a consultation and answers each question asked from answers; returns the conclusions.</summary>
+    Public Function Consult(ByVal inf As inference.engine, ByVal answers As Dictionary(Of String, String), Optional ByVal forward As Boolean = False) As String
+        Dim c = inf.consultControl
+        c.forwardCB.Checked = forward
+        c.startButton.PerformClick()
+        For round As Integer = 1 To 20
+            If Not c.answerButton.Enabled Then Exit For
+            Answer(answers)
+            c.answerButton.PerformClick()
+            Ui.Pump()
+        Next
+        Return String.Join(vbLf, c.conclusionPanel.Controls.Cast(Of Control)().Select(Function(x) x.Text))
+    End Function
+
+    ''' <summary>Puts the answers into the questions on show.</summary>
+    Public Sub Answer(ByVal answers As Dictionary(Of String, String))
+        For Each a As inference.Classes.attribute In inference.Module1.attributeTable.Values
+            If a.displayObject1s.Count = 0 OrElse Not answers.ContainsKey(a.name) Then Continue For
+            Dim ctl As Control = a.displayObject1s(0)
+            If ctl.Parent Is Nothing Then Continue For
+            If TypeOf ctl Is ListBox Then
+                DirectCast(ctl, ListBox).SelectedItem = answers(a.name)
+            Else
+                ctl.Text = answers(a.name)
+            End If
         Next
     End Sub
 End Module
