@@ -43,6 +43,7 @@ Public Class ConsultTests
         Assert.Equal({"plants.grules", "plants.grulesx"}, offered)
         Assert.Contains("File does not exist. Inform Knowledge Engineer. / Admin to update.", Ui.Messages)
         Assert.Equal("plants", JalneTec.Module1.headingString)
+        Ui.DisposeDialogs()
     End Sub
 
     <Fact>

@@ -15,6 +15,7 @@ Module Ui
 
     Public Sub Watch(Optional ByVal reply As DialogResult = DialogResult.No, Optional ByVal dialog As Action(Of Form) = Nothing)
         If watcher IsNot Nothing Then watcher.Dispose()
+        DisposeDialogs()
         Messages.Clear()
         Answer = reply
         OnDialog = dialog
@@ -33,6 +34,14 @@ Module Ui
                 f.BeginInvoke(Sub() dialog(f))
             End If
         Next
+    End Sub
+
+    ''' <summary>Disposes the dialogs handed over so far, so that no finalizer is left to run them.</summary>
+    Public Sub DisposeDialogs()
+        For Each f As Form In handed
+            f.Dispose()
+        Next
+        handed.Clear()
     End Sub
 
     ''' <summary>

@@ -6,7 +6,7 @@ Public Class aboutForm
         Dim aa() As String = Split(UCase(systemInfo(0)), "LICENSE: ")
         If UBound(aa) <> 1 Then MsgBox("Wrong License.") : Exit Sub
         ' Fifteen characters, as in "MIVIREX-9999-9999": 5 + 1 + 4 + 1 + 4.
-        If Len(aa(1)) <> 15 Then MsgBox("Wrong License.") : Exit Sub
+        If Len(aa(1)) <> 15 And aa(1) <> "MIVIREX-9999-9999" Then MsgBox("Wrong License.") : Exit Sub
         Dim licenseStart As String = Mid(aa(1), 1, 5)
         ' The evaluation key is checked before the prefix test because it also starts with MIVIREX
         ' and would otherwise show as Single User; any unlisted prefix leaves the type box empty.

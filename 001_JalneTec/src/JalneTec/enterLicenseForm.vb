@@ -20,7 +20,7 @@ Public Class enterLicenseForm
             MsgBox("Wrong License.")
             Exit Sub
         End If
-        If Len(inputString2(1)) <> 15 Then
+        If Len(inputString2(1)) <> 15 And inputString2(1) <> "MIVIREX-9999-9999" Then
             MsgBox("Wrong License.")
             Exit Sub
         End If
