@@ -10,7 +10,7 @@ Imports System.Text
     Public Const INTERFACESAFE_FOR_UNTRUSTED_CALLER = 1
     Public Const INTERFACESAFE_FOR_UNTRUSTED_DATA = 2
     Public Const IID_IDispatch = "{00020400-0000-0000-C000-000000000046}"
-    Public Const IID_IDispatchEx = "{a6ef9860-c720-11d0-9337-00a0c90dcaa9}"
+    Public Const IID_IDispatchEx = "{A6EF9860-C720-11D0-9337-00A0C90DCAA9}"
     Public Const IID_IPersistStorage As String = "{0000010A-0000-0000-C000-000000000046}"
     Public Const IID_IPersistStream As String = "{00000109-0000-0000-C000-000000000046}"
     Public Const IID_IPersistPropertyBag As String = "{37D84F60-42CB-11CE-8135-00AA004BB851}"
@@ -391,7 +391,7 @@ Imports System.Text
         Dim strGUID As String
 
         Rc = E_FAIL
-        strGUID = riid.ToString("B")
+        strGUID = UCase(riid.ToString("B"))
         pdwSupportedOptions = INTERFACESAFE_FOR_UNTRUSTED_CALLER Or INTERFACESAFE_FOR_UNTRUSTED_DATA
         Select Case strGUID
             Case IID_IDispatch, IID_IDispatchEx
@@ -416,7 +416,7 @@ Imports System.Text
 
         Rc = E_FAIL
 
-        strGUID = riid.ToString("B")
+        strGUID = UCase(riid.ToString("B"))
         Select Case strGUID
             Case IID_IDispatch, IID_IDispatchEx
                 If ((dwEnabledOptions And dwOptionsSetMask) = INTERFACESAFE_FOR_UNTRUSTED_CALLER And m_fSafeForScripting = True) Then
