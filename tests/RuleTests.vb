@@ -78,6 +78,6 @@ Public Class RuleTests
         c.answerButton.PerformClick()
         Kb.Answer(Answers("x", "2", "y", "1"))
         c.answerButton.PerformClick()
-        Assert.Contains("r=hot", String.Join(vbLf, c.conclusionPanel.Controls.Cast(Of Control)().Select(Function(x) x.Text)))
+        Assert.Contains("r=hot", Kb.Conclusions(inf))
     End Sub
 End Class

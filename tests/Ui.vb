@@ -97,7 +97,12 @@ Module Kb
             c.answerButton.PerformClick()
             Ui.Pump()
         Next
-        Return String.Join(vbLf, c.conclusionPanel.Controls.Cast(Of Control)().Select(Function(x) x.Text))
+        Return Conclusions(inf)
+    End Function
+
+    ''' <summary>The conclusions on show, one a line.</summary>
+    Public Function Conclusions(ByVal inf As inference.engine) As String
+        Return String.Join(vbLf, inf.consultControl.conclusionPanel.Controls.Cast(Of Control)().Select(Function(x) x.Text))
     End Function
 
     ''' <summary>Puts the answers into the questions on show.</summary>
