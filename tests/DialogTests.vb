@@ -35,12 +35,16 @@ Public Class DialogTests
     Public Sub ZoomRescalesTheFormAndTheEngine()
         Dim form = Admin()
         Dim button = form.getRules.Width, font = form.getRules.Font.Size, engine = form.Panel1.Controls(0).Width
+        Dim size = form.Size
+        form.systemCombo.SelectedItem = "Zoom 1.2"
+        Assert.Equal(New System.Drawing.Size(CInt(size.Width * 1.2), CInt(size.Height * 1.2)), form.Size)
         form.systemCombo.SelectedItem = "Zoom 1.5"
         Assert.Equal(CInt(button * 1.5), form.getRules.Width)
         Assert.Equal(font * 1.5F, form.getRules.Font.Size, 2)
         Assert.Equal(1.5F, inference.Module1.currentZoomsize)
         Assert.True(form.Panel1.Controls(0).Width > engine)
         form.systemCombo.SelectedItem = "Zoom 1.0"
+        Assert.Equal(size, form.Size)
         Assert.Equal(button, form.getRules.Width)
         Assert.Equal(font, form.getRules.Font.Size, 2)
         Assert.Equal(0, form.systemCombo.SelectedIndex)

@@ -48,13 +48,13 @@ Err:
     Private Sub resizeControl(ByVal c As Control)
         Dim o As originalType
         If Not originalSizes.TryGetValue(c.Name, o) Then Exit Sub
+        c.Font = New Font(c.Font.FontFamily, o.fontSize * currentZoomsize, c.Font.Style)
         c.Width = CInt(o.width * currentZoomsize)
         c.Height = CInt(o.height * currentZoomsize)
         If Not TypeOf c Is Form Then
             c.Left = CInt(o.left * currentZoomsize)
             c.Top = CInt(o.top * currentZoomsize)
         End If
-        c.Font = New Font(c.Font.FontFamily, o.fontSize * currentZoomsize, c.Font.Style)
         If TypeOf c Is UserControl Then Exit Sub
         For Each child As Control In c.Controls
             resizeControl(child)
