@@ -22,6 +22,18 @@ Public Class ConsultTests
     End Sub
 
     <Fact>
+    Public Sub FileReferencesAreFoundForABaseChosenInMonosFileDialog()
+        Dim form = InferenceForm()
+        form.openFiles(Application.StartupPath & "\MivirexFiles/plants.grules")
+        Dim inf As inference.engine = form.Panel1.Controls(0)
+        Assert.Contains("advice=water less CNF=90", Kb.Consult(inf, Yellow))
+        Dim ref As Button = inf.consultControl.conclusionPanel.Controls.OfType(Of Button)().First(Function(b) b.Text.StartsWith("Ref:"))
+        ref.PerformClick()
+        Assert.DoesNotContain(Ui.Messages, Function(m) m.EndsWith("not found."))
+        Assert.Equal(File.ReadAllText(Application.StartupPath & "/MivirexFiles/care.txt"), inf.consultControl.explainPanel.Controls(0).Text)
+    End Sub
+
+    <Fact>
     Public Sub PreselectedFilesAreOfferedAndLoaded()
         Dim form = InferenceForm()
         JalneTec.Module1.currentUser.preselect = True

@@ -10,7 +10,7 @@ Public Class EditTests
         Dim inf As inference.engine = form.Panel1.Controls(0)
         form.editButton.PerformClick()
         Dim edit = inf.editControl
-        Assert.Equal(copy, edit.fileName1Text.Text)
+        Assert.Equal(copy.Replace("/", "\"), edit.fileName1Text.Text)
         Assert.Contains("advice = water less", edit.ruleText.Text)
 
         Ui.Watch(DialogResult.Yes)

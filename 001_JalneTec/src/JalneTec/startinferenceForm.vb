@@ -130,6 +130,7 @@ errtrap:
     End Sub
     Public Sub openFiles(ByVal fileName As String)
         On Error GoTo errtrap
+        fileName = Replace(fileName, "/", "\")
 
         Dim sR As System.IO.StreamReader = System.IO.File.OpenText(fileName)
 
