@@ -70,7 +70,7 @@ Public Class DialogTests
     End Sub
 
     <Fact>
-    Public Sub LicenceDialogShowsTheEvaluationAndSavesTheUsersPassword()
+    Public Sub LicenceDialogShowsTheEvaluationAndItsSaveOutlivesAnotherDialogsSave()
         Dim form = Admin()
         Dim shown As String = ""
         Change(form, "Edit license & Default Users.", Sub(f)
@@ -90,7 +90,10 @@ Public Class DialogTests
         Assert.Equal("Evaluation|Evaluation|Mivirex|MivirexAdmin", shown)
         Assert.Equal({"Password for User not verified.", "Some mandatory fields empty.", "Invalid License, Not recorded.",
                       "New License Info. recorded. You may need to logout and re-login."}, Ui.Messages.Skip(Ui.Messages.Count - 4))
+        Change(form, "Edit file type extensions.", Sub(f) DirectCast(f, JalneTec.changeFileTypeForm).enterButton.PerformClick())
         Ui.Start()
+        My.MyProject.Forms.loginForm.hintButton.PerformClick()
+        Assert.Equal("the secret", Ui.Messages.Last())
         LoginTests.LogIn("Mivirex", "Mivirex")
         Assert.Equal("Wrong password.", Ui.Messages.Last())
         LoginTests.LogIn("Mivirex", "secret")
@@ -105,6 +108,7 @@ Public Class DialogTests
         Change(form, "Go to the Mivirex-Web folder.", Sub(f) opened = True, DialogResult.Cancel)
         Assert.True(opened)
         Assert.Equal(Application.StartupPath & "\mivirex-web", form.OpenFileDialog1.InitialDirectory)
+        Assert.Equal("All files(*.*)|*.*", form.OpenFileDialog1.Filter)
         Assert.True(Directory.Exists(Application.StartupPath & "/mivirex-web"))
     End Sub
 

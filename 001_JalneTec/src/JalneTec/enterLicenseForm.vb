@@ -2,7 +2,6 @@ Namespace JalneTec
 Public Class enterLicenseForm
 
     Dim decryptedText As String
-    Dim systemInfo() As String
     Dim license, preselectString As String
 
     Private Sub enterLicenseForm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load

@@ -483,6 +483,7 @@ errTrap:
             'GO to mivirex-web folder
             OpenFileDialog1.FileName = ""
             OpenFileDialog1.InitialDirectory = Application.StartupPath & "\mivirex-web"
+            OpenFileDialog1.Filter = "All files(*.*)|*.*"
             OpenFileDialog1.ShowDialog()
         ElseIf systemCombo.SelectedIndex = 7 Then
             'convert .out to .grules
