@@ -153,11 +153,18 @@ Public Class DialogTests
                                                        d.addExtButton.PerformClick()
                                                        d.extensionList.SelectedIndex = 0
                                                        d.removeExtButton.PerformClick()
+                                                       d.editedExt.Text = "jpg" : d.editExtCombo.SelectedIndex = 1
+                                                       d.enterEditedButton.PerformClick()
+                                                       d.extensionList.SelectedIndex = d.extensionList.Items.Count - 1
+                                                       d.editButton.PerformClick()
+                                                       d.editExtCombo.SelectedIndex = 2
+                                                       d.enterEditedButton.PerformClick()
                                                        d.enterButton.PerformClick()
                                                    End Sub)
         Assert.Equal({"No file type selected.", "No file extension entered.", "File extension already added.",
-                      "System entry cannot be removed.", "File extensions saved for next login."}, Ui.Messages)
-        Assert.Equal(1, inference.Module1.findFileType("notes.md"))
+                      "System entry cannot be removed.", "System entry cannot be edited.", "File extensions saved for next login."}, Ui.Messages)
+        Assert.Equal(2, inference.Module1.findFileType("notes.md"))
+        Assert.Equal(2, inference.Module1.findFileType("photo.jpg"))
         Ui.Start()
         Assert.True(JalneTec.Module1.fileTypeList.FindStringExact("md") >= 0)
     End Sub
@@ -174,6 +181,7 @@ Public Class DialogTests
                                                         d.removeExtButton.PerformClick()
                                                         d.knowledgeList.SelectedIndex = 1
                                                         d.removeExtButton.PerformClick()
+                                                        d.endUserCombo.SelectedIndex = 0
                                                         d.enterButton.PerformClick()
                                                     End Sub)
         Assert.Equal({"Please select a User at the top.", "No selection detected.", "File saved. ..."}, Ui.Messages)
@@ -199,14 +207,20 @@ Public Class DialogTests
                                                        d.newLoginID.Text = "Ann" : d.newPassword.Text = "x" : d.newPasswordHint.Text = "x"
                                                        d.addUserButton.PerformClick()
                                                        d.endUserList.SelectedIndex = 0
+                                                       d.oldLoginID.Text = "Ann" : d.oldPassword.Text = "x" : d.oldPasswordHint.Text = "x"
+                                                       d.enterEditedButton.PerformClick()
                                                        d.editButton.PerformClick()
                                                        d.oldPassword.Text = "pw3"
+                                                       d.endUserList.SelectedIndex = 1
+                                                       d.enterEditedButton.PerformClick()
+                                                       d.endUserList.SelectedIndex = 0
                                                        d.enterEditedButton.PerformClick()
                                                        d.endUserList.SelectedIndex = 1
                                                        d.removeExtButton.PerformClick()
                                                        d.enterButton.PerformClick()
                                                    End Sub)
-        Assert.Equal({"No login ID", "No Password", "No Password Hint.", "LoginID already exists", "Changes saved for next login."}, Ui.Messages)
+        Assert.Equal({"No login ID", "No Password", "No Password Hint.", "LoginID already exists", "Press Edit for the selected user first.",
+                      "Press Edit for the selected user first.", "Changes saved for next login."}, Ui.Messages)
         Ui.Start()
         Dim login As JalneTec.loginForm = My.MyProject.Forms.loginForm
         Assert.Equal(New Object() {"Mivirex", "MivirexAdmin", "Ann"}, login.loginIDCombo.Items.Cast(Of Object)().ToArray())

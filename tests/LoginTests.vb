@@ -10,6 +10,10 @@ Public Class LoginTests
     <Fact>
     Public Sub UserAndAdminLogInAndAWrongPasswordIsRefused()
         Ui.Start()
+        Dim loginScreen As JalneTec.loginForm = My.MyProject.Forms.loginForm
+        Assert.Equal("", loginScreen.passwordText.Text)
+        loginScreen.loginIDCombo.SelectedItem = "MivirexAdmin"
+        Assert.Equal("", loginScreen.passwordText.Text)
         LogIn("MivirexAdmin", "")
         Assert.Equal("Please enter password", Ui.Messages.Last())
         LogIn("MivirexAdmin", "Mivirex")

@@ -34,6 +34,8 @@ Public Class RuleTests
         Kb.Load(Rules("<R> r1: if x > $limit then r = a"))
         Dim limit As inference.Classes.attribute = inference.Module1.attributeTable("LIMIT")
         Assert.Equal(CInt(inference.anink.number), limit.valueType)
+        Kb.Load(Rules("<R> r1: if x > $5 then r = a"))
+        Assert.Contains(Ui.Messages, Function(m) m.Contains("Attribute Name must not be numeric"))
     End Sub
 
     <Fact>
@@ -60,6 +62,24 @@ Public Class RuleTests
 
         inf = Kb.Load(Rules("<R> r1: if g > 0.5 then r = high", "<R> r2: if g <= 0.5 then r = low") & "<form><f>g = x {0/0, 10/1}</form><vari><v>x <p>numeric 2,8</vari>")
         Assert.Contains("r=high", Kb.Consult(inf, Answers("x", "8")))
+
+        inf = Kb.Load(Rules("<R> r1: if w = 18 then r = ok") & "<form><f>w = [a-2] * 3</form><vari><v>a <p>numeric 8,9</vari>")
+        Assert.Contains("r=ok", Kb.Consult(inf, Answers("a", "8")))
+
+        inf = Kb.Load(Rules("<R> r1: if g > 0.5 then r = high", "<R> r2: if g <= 0.5 then r = low") & "<form><f>g = x {0/1, 10/0}</form><vari><v>x <p>numeric 2,8</vari>")
+        Assert.Contains("r=low", Kb.Consult(inf, Answers("x", "8")))
+
+        inf = Kb.Load(Rules("<R> r1: if z < 1 then r = near", "<R> r2: if z >= 1 then r = far") & "<form><f>z := {a/10/4, b/5/1}</form><vari><v>a <p>numeric 12,2<v>b <p>numeric 5,6</vari>")
+        Assert.Contains("r=near", Kb.Consult(inf, Answers("a", "12", "b", "5")))
+
+        Dim culture = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+        Try
+            inf = Kb.Load(Rules("<R> r1: if w = 3.5 then r = ok") & "<form><f>w = a / 2 + 1</form><vari><v>a <p>numeric 5,6</vari>")
+            Assert.Contains("r=ok", Kb.Consult(inf, Answers("a", "5")))
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = culture
+        End Try
 
         Dim inline = Rules("<R> r1: if {x * 2} > 10 then r = big", "<R> r2: if {x * 2} <= 10 then r = small") & "<vari><v>x <p>numeric 2,8</vari>"
         Assert.Contains("r=big", Kb.Consult(Kb.Load(inline), Answers("x", "8")))

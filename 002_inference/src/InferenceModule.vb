@@ -444,18 +444,18 @@ errorHandler:
             End If
 
             ' The result is rounded to 2 decimals before it is stored as text, so 3.14159 is
-            ' stored as 3.14.
+            ' stored as 3.14, with a "." whatever the locale, as Val reads it back.
             finalResult = CType(System.Math.Round(finalResult, 2), Single)
 
             If attributey.values.Count = 0 Then			'New Attribute
-                attributey.values.Add(CType(finalResult, String))
+                attributey.values.Add(finalResult.ToString(Globalization.CultureInfo.InvariantCulture))
                 attributey.assignedCNFs.Add(resultinCNF)
                 attributey.sources.Add("(F)")
 
             Else				'Existing Attribute
-                attributey.values.Item(0) = CType(finalResult, String)
+                attributey.values.Item(0) = finalResult.ToString(Globalization.CultureInfo.InvariantCulture)
                 attributey.assignedCNFs.Item(0) = resultinCNF
-                attributey.sources.Add("(F)")
+                attributey.sources.Item(0) = "(F)"
             End If
 
             formulax.satisfied = 1			'Evaluated successfully

@@ -221,6 +221,11 @@ Public Class changeFileTypeForm
             Exit Sub
         End If
 
+        If InStr(CType(extensionList.SelectedItem, String), "|Sys") > 0 Then
+            MsgBox("System entry cannot be edited.")
+            Exit Sub
+        End If
+
         ' Get existing object
         item = Split(CType(extensionList.SelectedItem, String), "|")
         ' Trim strips the padding added by updateDisplay, so the lookup uses the bare extension.
@@ -229,9 +234,9 @@ Public Class changeFileTypeForm
 
         editedExt.Text = Trim(editedExt.Text)
         ' Update existing object
-        ' Extension
+        ' Extension; the entry itself may keep its extension.
         duplicateIndex = fileTypeList.FindStringExact(editedExt.Text)
-        If duplicateIndex < 0 Then
+        If duplicateIndex < 0 Or duplicateIndex = index Then
             modExt.extension = editedExt.Text
         Else
             MsgBox("File extension already added.")

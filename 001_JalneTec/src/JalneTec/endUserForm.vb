@@ -134,6 +134,10 @@ Public Class endUserForm
         If endUserList.SelectedIndex < 0 Then
             MsgBox("No selection")
             Exit Sub
+        ElseIf thisUser Is Nothing OrElse UCase(Trim(Split(endUserList.SelectedItem, "|")(0))) <> UCase(thisUser.loginID) Then
+            ' The selected row must be the one Edit took thisUser from.
+            MsgBox("Press Edit for the selected user first.")
+            Exit Sub
         ElseIf Len(oldLoginID.Text) = 0 Then
             MsgBox("No login ID")
             Exit Sub

@@ -269,11 +269,8 @@ Public Class loginForm
 
     Private Sub loginIDCombo_SelectedIndexChanged(ByVal sender As System.Object, _
     ByVal e As System.EventArgs) Handles loginIDCombo.SelectedIndexChanged
-        If loginIDCombo.SelectedIndex = 1 Then
-            passwordText.Text = "MivirexAdmin"
-        Else
-            passwordText.Text = "Mivirex"
-        End If
+        ' A password typed for the previous login ID is cleared.
+        passwordText.Text = ""
     End Sub
     Private Sub resetSystemFile()
         Dim desKey As String = "PLACEHOLDER_DES_KEY"

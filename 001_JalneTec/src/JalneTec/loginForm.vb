@@ -70,7 +70,7 @@ Partial Class loginForm
         Me.passwordText.PasswordChar = Global.Microsoft.VisualBasic.ChrW(42)
         Me.passwordText.Size = New System.Drawing.Size(219, 26)
         Me.passwordText.TabIndex = 1
-        Me.passwordText.Text = "Mivirex"
+        Me.passwordText.Text = ""
         '
         'Label3
         '

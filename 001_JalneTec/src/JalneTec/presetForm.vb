@@ -63,7 +63,8 @@ Public Class presetForm
         Dim info As String = ""
         Dim iDx As Integer
 
-        If endUserCombo.SelectedIndex > 0 Then
+        ' thisUser is the user whose list is shown; the combo may already show the next choice.
+        If Not thisUser Is Nothing Then
             For i As Integer = 0 To knowledgeList.Items.Count - 1
                 ' The separator goes only between entries, so two files give "a" Chr(30) "b" with
                 ' none trailing.

@@ -83,7 +83,7 @@ Public Class Classes
             ruleLabel = _ruleLabel
             ruleNumber = _ruleNumber
 
-            _ruleString = Trim(Replace(_ruleString, vbCrLf, ""))
+            _ruleString = Trim(Replace(_ruleString, vbCrLf, " "))
             ' The keywords need a space on each side and match in any case, so "IF a=1 THEN b=2"
             ' splits but "a=1then b=2" does not. With no " then " the read of sarray(1) raises an
             ' error that lands at L1.
@@ -369,7 +369,7 @@ L1:
                     i = InStr(attributeValue, ",")
                     aVariable = attributeTable(UCase(Trim(Mid(attributeValue, 2, i - 2))))
                     If aVariable Is Nothing Then
-                        aVariable = New attribute(Trim(Mid(attributeValue, 2, i - 2)), "", anink.number)
+                        aVariable = New attribute(Trim(Mid(attributeValue, 2, i - 2)), errorMessage, anink.number)
                         attributeTable.Add(UCase(aVariable.name), aVariable)
                     End If
                 Else
@@ -377,7 +377,7 @@ L1:
                     ' it in the table.
                     aVariable = attributeTable(UCase(Mid(attributeValue, 2)))
                     If aVariable Is Nothing Then
-                        aVariable = New attribute(Mid(attributeValue, 2), "", anink.number)
+                        aVariable = New attribute(Mid(attributeValue, 2), errorMessage, anink.number)
                         attributeTable.Add(UCase(aVariable.name), aVariable)
                     End If
                 End If
@@ -786,14 +786,15 @@ L0:
             Dim j As Integer
             If valueType > 2 Then
                 sarray = Split(_value, ",")
+                ' True when at least one value of the list was new.
                 For i = 0 To UBound(sarray)
                     j = valueSet.FindStringExact(sarray(i))
                     If j < 0 Then
                         valueSet.Items.Add(sarray(i))
-                        Return True
+                        addValue = True
                     End If
-                    Return False
                 Next
+                Return addValue
             Else
                 ' ListBox.FindStringExact ignores case, so a value differing only in case is not
                 ' added again.

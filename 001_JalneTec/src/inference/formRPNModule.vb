@@ -37,7 +37,7 @@ Module formRPNModule
             ElseIf (variablex > point(i, 0)) And (variablex < point(1 + i, 0)) Then
                 ' Linear interpolation between neighbouring points: with (0,0) and (10,1), x = 4
                 ' gives 0 + 4/10 * 1 = 0.4.
-                variabley = point(i, 1) + Math.Abs((variablex - point(i, 0)) / (point(1 + i, 0) - point(i, 0)) * (point(1 + i, 1) - point(i, 1)))
+                variabley = point(i, 1) + (variablex - point(i, 0)) / (point(1 + i, 0) - point(i, 0)) * (point(1 + i, 1) - point(i, 1))
                 Return (variabley)
             End If
             i += 1
@@ -60,6 +60,7 @@ Module formRPNModule
 
         For index1 As Integer = 0 To formulax.variableList.Items.Count - 1
             'need to get variablex from answer list and in same Case from facts(text)
+            variablex = 0
             index = answers.FindStringExact(formulax.variableList.Items(index1))
             If index >= 0 Then
                 variablex = answers.Items(index).values(0)
@@ -97,10 +98,10 @@ Module formRPNModule
             thisToken = Mid(formula, i, 1)
             If thisToken <> " " Then
                 If isOperator(thisToken) Then
-                    ' While unaryFlag is set (from an opening bracket until a closing one), + and
-                    ' - are kept inside the current token instead of becoming operators, so "(-x)"
-                    ' yields the token "-x".
-                    If unaryFlag And (thisToken = "-" Or thisToken = "+") Then
+                    ' While unaryFlag is set (from an opening bracket until a closing one), a + or
+                    ' - that starts a token is kept inside it instead of becoming an operator, so
+                    ' "(-x)" yields the token "-x" and "(a-b)" the tokens "a", "-", "b".
+                    If unaryFlag And (thisToken = "-" Or thisToken = "+") And Len(token) = 0 Then
                         'this ia a negative number or positive number
                         token = token & thisToken
                     Else
@@ -321,7 +322,8 @@ Module formRPNModule
                 ' The first pop is the right operand and the second the left, so "a b -" gives a -
                 ' b.
                 result = calculate(strings(index), Val(operatorStack.Pop), Val(num1))
-                operatorStack.Push(result)
+                ' Str writes a "." whatever the locale, as Val reads it.
+                operatorStack.Push(Str(result))
             ElseIf isUnary(strings(index)) Then
                 strings(index) = UCase(strings(index))
                 num1 = Val(operatorStack.Pop)
@@ -352,14 +354,15 @@ Module formRPNModule
                     ' @SQR squares its argument, unlike @SQRT.
                     result = num1 * num1
                 End If
-                operatorStack.Push(result)
+                operatorStack.Push(Str(result))
             Else
                 operatorStack.Push(strings(index))
             End If
         Next
-        Return operatorStack.Pop
+        Return Val(operatorStack.Pop)
 888:
-        MsgBox("ModuleFormRPN:" & System.Reflection.MethodBase.GetCurrentMethod().Name & "::" & Err.Description)
+        ' evaluateFormula's handler turns the error into its errorMessage.
+        Err.Raise(Err.Number, , Err.Description)
     End Function
 
 End Module
