@@ -20,6 +20,10 @@ Public Class RuleTests
         Assert.Contains("There is error in the rules. Ignore? (Y/N)", Ui.Messages)
         Assert.False(inf.changeMode(1, 1))
 
+        Ui.Watch()
+        Kb.Load(Rules("<R> r1: if x = 1 then r = a") & "<vari><v>x <p>numeric 0/10/0</vari>")
+        Assert.Contains("Error:Numeric choices expected for :Variable:1:x", Ui.Messages)
+
         Dim thirty = Enumerable.Range(1, 30).Select(Function(i) "<R> r" & i & ": if x = " & i & " then r = v" & i).ToArray()
         Ui.Watch()
         Kb.Load(Rules(thirty) & "<vari><v>x <p>numeric 1,2</vari>")
@@ -85,6 +89,17 @@ Public Class RuleTests
         Assert.Contains("r=big", Kb.Consult(Kb.Load(inline), Answers("x", "8")))
         Assert.Contains("r=small", Kb.Consult(Kb.Load(inline), Answers("x", "2")))
         Assert.DoesNotContain(Ui.Messages, Function(m) m.Contains("updateFacts"))
+    End Sub
+
+    <Fact>
+    Public Sub EachDefinedFactKeepsTheCnfOfItsOwnRow()
+        Ui.Watch()
+        Dim inf = Kb.Load(Rules("<R> r1: if season = summer then r = hot", "<R> r2: if wind = low then r = calm") &
+                          "<defi><D>season = summer <p> cnf 80<D>wind = low</defi>")
+        inf.consultControl.CompleteCombo.SelectedItem = "Complete"
+        Dim conclusions = Kb.Consult(inf, Answers()).Split(CChar(vbLf))
+        Assert.Contains("r=hot CNF=80", conclusions)
+        Assert.Contains("r=calm", conclusions)
     End Sub
 
     <Fact>

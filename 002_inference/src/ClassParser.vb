@@ -394,10 +394,11 @@ L0:
 
         ' check if the input string represents a loop spec.
         Private Function isLoop(ByVal stringx As String) As Boolean
-            ' A loop spec is start/end/step with three numeric parts, e.g. "0/10/2.5".
+            ' A loop spec is start/end/step with three numeric parts and a step other than 0, e.g.
+            ' "0/10/2.5".
             Dim x() As String = Split(stringx, "/")
             If UBound(x) <> 2 Then Return False
-            If IsNumeric(x(0)) And IsNumeric(x(1)) And IsNumeric(x(2)) Then Return True Else Return False
+            If IsNumeric(x(0)) And IsNumeric(x(1)) And IsNumeric(x(2)) AndAlso Val(x(2)) <> 0 Then Return True Else Return False
         End Function
 
         ' parse Defi, Form, Questions sections
@@ -408,8 +409,7 @@ L0:
 
             On Error GoTo L0
             Dim errStr As String = ""
-            ' cnfx is declared once outside the row loop, so a CNF given on one Defi row also
-            ' applies to later rows that give none.
+            ' cnfx goes back to 100 on each Defi row, so a row that gives no CNF gets 100.
             Dim cnfx As Int16 = 100
             Dim rowx() As String = Split(factsString, "<D>", , vbTextCompare)
             For N1 = 0 To UBound(rowx)
@@ -417,12 +417,14 @@ L0:
                 If Len(rowx(N1)) > 0 Then
                     Dim pl As Integer = InStr(rowx(N1), "<P>", vbTextCompare)
                     Dim tempCNF$ = ""
+                    cnfx = 100
                     If pl > 0 Then
                         Dim properties$ = Trim(Mid(rowx(N1), pl))
                         rowx(N1) = Trim(Mid(rowx(N1), 1, pl - 1))
 
                         Dim spropertyX() As String = Split(properties, "<P>", , vbTextCompare)
                         For N2 = 0 To UBound(spropertyX)
+                            spropertyX(N2) = Trim(spropertyX(N2))
                             If UCase(Mid(spropertyX(N2), 1, 5)) = "TEXT " Then
                                 tempCNF = Trim(Mid(spropertyX(N2), 6))
                             ElseIf UCase(Mid(spropertyX(N2), 1, 4)) = "CNF " Then

@@ -313,7 +313,7 @@ Err:
         Dim fontNewInt As Single
         'normally a control font will be part of the original sizes
         If InStr(UCase(cf.Name), "MICROSOFT") > 0 Then
-            getChangeFont = cf
+            Return cf
         End If
 
         Dim newFontName As String
@@ -351,7 +351,7 @@ Err:
 
         Dim fontNewSize As Single
         If currentZoomsize < 0.81 Then
-            fontNewSize = 0.85
+            fontNewSize = 8.5
         Else
             ' Original sizes snap to fixed steps per zoom band; at zoom 1.15 an 11 point font
             ' becomes 14.25. Sizes of 16 or more are kept between zoom 0.81 and 1.1, and sizes of
@@ -454,9 +454,9 @@ Err:
         ' how many sub controls does the c control have
         Dim newCount As Integer = c.Controls.Count
         Dim oldIndex As Integer
-        ' A missing list and a list whose upper bound is 0 both count as empty, so writing starts
-        ' at slot 0.
-        If currentCount = 0 Then
+        ' A missing list, and the one unnamed slot made for a screen, count as empty, so writing
+        ' starts at slot 0.
+        If originalSizes(targetIndex).subControls Is Nothing OrElse (currentCount = 0 And originalSizes(targetIndex).subControls(0).subControlName Is Nothing) Then
             oldIndex = 0
             ReDim Preserve originalSizes(targetIndex).subControls(currentCount + newCount - 1)
         Else

@@ -148,7 +148,7 @@ Public Class EditRules
 
     End Sub
 
-    Private Sub EditRules_KeyDown(sender As Object, e As KeyEventArgs) Handles MyBase.GotFocus
+    Private Sub EditRules_KeyDown(sender As Object, e As KeyEventArgs) Handles MyBase.KeyDown
 
     End Sub
 

@@ -5,7 +5,7 @@ Module sRTFModule1
 
     ''' <summary>
     ''' Copies in 2000-byte chunks until Read returns 0, then flushes. Neither stream is closed
-    ''' here.
+    ''' here, and an error passes on to the caller.
     ''' </summary>
     Public Sub CopyStream(ByRef input As Stream, ByRef output As Stream)
         Dim buffer As Byte() = New Byte(1999) {}
@@ -22,7 +22,7 @@ Module sRTFModule1
         Return
 L0:
 888:
-        MsgBox("sRTFModule:" & System.Reflection.MethodBase.GetCurrentMethod().Name & "::" & Err.Description)
+        Err.Raise(Err.Number, , Err.Description)
     End Sub
 
     Public Function RTFCompress(ByVal strInput As String) As String
