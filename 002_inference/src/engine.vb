@@ -337,6 +337,8 @@ Imports System.Text
     End Sub
 
     Public Function getCRulesString() As String
+        ' Before the edit view was ever opened there are no edited rules to hand back.
+        If editControl Is Nothing Then Return ""
         getCRulesString = RTFCompress(editControl.ruleText.Text)
     End Function
 

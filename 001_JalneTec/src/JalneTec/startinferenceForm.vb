@@ -187,6 +187,7 @@ errtrap:
         Exit Sub
 errtrap:
 888:    MsgBox(Me.Name & ":" & System.Reflection.MethodBase.GetCurrentMethod().Name & "::" & Err.Description)
+        getRules.Enabled = True : systemCombo.Enabled = True : guideButton.Enabled = True : consultButton.Enabled = True
 
     End Sub
 
@@ -281,7 +282,7 @@ errtrap:
         Dim sR As System.IO.StreamReader = System.IO.File.OpenText(fileName)
         definitionsString = sR.ReadToEnd
         sR.Close()
-        Dim nameafile As String = Replace(fileName, ".out", ".names")
+        Dim nameafile As String = System.IO.Path.ChangeExtension(fileName, ".names")
         If System.IO.File.Exists(nameafile) = False Then
             nI = MsgBox("Name File:" & nameafile & " not found. It is need for constructed attributes only. Continue?", MsgBoxStyle.YesNo)
             If nI = vbNo Then
@@ -293,7 +294,7 @@ errtrap:
             sR.Close()
 
         End If
-        Dim outfile As String = Replace(fileName, ".out", ".grules")
+        Dim outfile As String = System.IO.Path.ChangeExtension(fileName, ".grules")
         If System.IO.File.Exists(outfile) = True Then
             nI = MsgBox("Output File:" & outfile & " already exist. Overwrite?", MsgBoxStyle.YesNo)
             If nI = vbNo Then
@@ -411,6 +412,7 @@ errtrap:
         Exit Sub
 errTrap:
 888:    MsgBox(Me.Name & ":" & System.Reflection.MethodBase.GetCurrentMethod().Name & "::" & Err.Description)
+        If sW IsNot Nothing Then sW.Close()
 
     End Sub
     Private Sub readXls()

@@ -815,11 +815,10 @@ ERR_:
                         attributeTable.Item(UCase(displayedQ.Items(k)))
                         If attribute Is Nothing Then
 
-                            displayedQuestions.Items.Add(New Classes.attribute(displayedQ.Items(k), _
-                                                                    "", 3))
-                            haveNewQuestion = True
-
+                            ' One object is asked and kept in the table, so its answer reaches it.
                             attribute = New Classes.attribute(displayedQ.Items(k), "", 3)
+                            displayedQuestions.Items.Add(attribute)
+                            haveNewQuestion = True
 
                             attributeTable.Add(UCase(attribute.name), attribute)
                         Else
@@ -1046,9 +1045,9 @@ ERR_:
                 Dim attribute As Classes.attribute = _
                             attributeTable.Item(UCase(displayedQ.Items(i)))
                 If attribute Is Nothing Then
-                    displayedQuestions.Items.Add(New Classes.attribute(displayedQ.Items(i), _
-                                                            "", 3))
-                    attributeTable.Add(UCase(displayedQ.Items(i)), New Classes.attribute(displayedQ.Items(i), "", 3))
+                    attribute = New Classes.attribute(displayedQ.Items(i), "", 3)
+                    displayedQuestions.Items.Add(attribute)
+                    attributeTable.Add(UCase(displayedQ.Items(i)), attribute)
                 Else
                     ' A non-negative displayObjectType marks an attribute that can be asked. A
                     ' negative type means it has to be derived.
@@ -2041,7 +2040,7 @@ ERR_:
             ElseIf attributex.displayObjectType = 4 Then
                 Dim answerText As TextBox = attributex.displayObject1s(0)
                 temString = Trim(answerText.Text)
-                If Len(answerText.Text) > 0 Then
+                If Len(temString) > 0 Then
                     If Not checkNumericOK(attributex, temString) Then Return False
                 End If
 

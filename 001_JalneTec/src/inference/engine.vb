@@ -267,7 +267,8 @@ err1: '888:
         If currentMode <> mode Or rulesChanged Then
             inference_LoadMe(mode)
         End If
-        currentMode = _mode
+        ' A load the user called off leaves the mode as it was.
+        If continueOK Then currentMode = _mode
         If mode = 1 And userType = 0 Then
             orulesString = Nothing
         End If
@@ -302,6 +303,8 @@ err1: '888:
         MsgBox(Me.Name & ":" & System.Reflection.MethodInfo.GetCurrentMethod.Name & "::" & Err.Description)
     End Sub
     Public Function getCRulesString() As String
+        ' Before the edit view was ever opened there are no edited rules to hand back.
+        If editControl Is Nothing Then Return ""
         Return RTFCompress(editControl.ruleText.Text)
 
     End Function
