@@ -65,7 +65,7 @@ Public Class Classparser
                 ' Goals lose their line breaks and are joined with commas into objectivesString.
                 tempString = Replace(tempString, vbCr, "")
                 tempString = Replace(tempString, vbLf, "")
-                If Len(objectivesString) > 1 Then objectivesString = objectivesString & ","
+                If Len(objectivesString) > 0 Then objectivesString = objectivesString & ","
                 objectivesString = objectivesString & tempString
 
                 ' Searching from locClose + 6, the ">" of the closing tag, finds the next pair
@@ -761,12 +761,13 @@ L0:
                                             If isLoop(v(N3)) Then
                                                 ' generate values using loop
                                                 Dim w() As String = Split(v(N3), "/")
-                                                ' decp is the position of the last "." in the step,
-                                                ' or 0 without one, and is used as the number of
-                                                ' decimals to round to. Step "0.5" gives 2, so
-                                                ' "0/1/0.5" adds 0, 0.5 and 1. Rounding removes the
-                                                ' drift from adding a Single step repeatedly.
-                                                Dim decp As Integer = InStrRev(w(2), ".")
+                                                ' decp is the number of digits after the last "."
+                                                ' in the step, or 0 without one, and is used as the
+                                                ' number of decimals to round to. Step "0.5" gives
+                                                ' 1, so "0/1/0.5" adds 0, 0.5 and 1. Rounding
+                                                ' removes the drift from adding a Single step
+                                                ' repeatedly.
+                                                Dim decp As Integer = If(InStr(w(2), ".") > 0, Len(w(2)) - InStrRev(w(2), "."), 0)
                                                 For x As Single = Val(w(0)) To Val(w(1)) Step Val(w(2))
 
                                                     facts.addValue(Math.Round(x, decp))
@@ -873,7 +874,7 @@ L0:
                                             If isLoop(v(N3)) Then
                                                 ' generate values using loop
                                                 Dim w() As String = Split(v(N3), "/")
-                                                Dim decp As Integer = InStrRev(w(2), ".")
+                                                Dim decp As Integer = If(InStr(w(2), ".") > 0, Len(w(2)) - InStrRev(w(2), "."), 0)
                                                 For x As Single = Val(w(0)) To Val(w(1)) Step Val(w(2))
                                                     facts.addValue(Math.Round(x, decp))
                                                 Next

@@ -91,7 +91,8 @@ Public Class ClassReSizeUC
             For j = 0 To UBound(originalSizes(targetIndex).subControls)
                 ' There is no Exit For, so with duplicate names the last recorded entry is the one
                 ' applied.
-                If c.Controls(i).Name = originalSizes(targetIndex).subControls(j).subControlName Then
+                ' A spare slot has no name at all (Nothing), so it matches no control.
+                If c.Controls(i).Name = originalSizes(targetIndex).subControls(j).subControlName And originalSizes(targetIndex).subControls(j).subControlName IsNot Nothing Then
                     foundHere = j
                     found = True
                 End If
@@ -130,9 +131,10 @@ Err:
         Dim destBitMap As Bitmap
         Dim graph As Graphics
         Try
-            ' This scales the image currently shown, so each zoom resamples the previous result. A
-            ' PictureBox with no image fails here and keeps its image.
-            sourceBitMap = New Bitmap(tempPicture.Image)
+            ' This scales the first image, kept in Tag, so a zoom does not resample an earlier
+            ' result. A PictureBox with no image fails here and keeps its image.
+            If tempPicture.Tag Is Nothing Then tempPicture.Tag = tempPicture.Image
+            sourceBitMap = New Bitmap(CType(tempPicture.Tag, Image))
             destBitMap = New Bitmap(controlObject.Width, controlObject.Height)
             'create resized version of this image
 
@@ -140,9 +142,13 @@ Err:
 
             'draw the resized image in memory
             graph.DrawImage(sourceBitMap, 0, 0, destBitMap.Width + 1, destBitMap.Height + 1)
+            graph.Dispose()
+            sourceBitMap.Dispose()
 
-            'reset image source to the resized image
+            'reset image source to the resized image; an earlier resized copy is released
+            Dim oldImage As Image = tempPicture.Image
             tempPicture.Image = destBitMap
+            If oldImage IsNot tempPicture.Tag Then oldImage.Dispose()
 
 
         Catch ex2 As Exception
@@ -281,8 +287,9 @@ Err:
                 End If
             Next
             If Not foundForm Then
-                ' When no name matches, index stays 0, so slot 0 is applied after the message.
+                ' When no name matches, the screen is left as it is after the message.
                 MsgBox("ReSizeFormError")
+                Exit Sub
             End If
             'return all subcontrols to their default size
             f.Width = originalSizes(index).width * currentZoomsize
@@ -510,7 +517,7 @@ Err:
             originalSizes(0).fontSizes(q) = tF.Controls(q).Font.Size
             originalSizes(0).controlNames(q) = tF.Controls(q).Name
             ' now do subcontrols if any
-            If tF.Controls(q).Controls.Count > 1 Then
+            If tF.Controls(q).Controls.Count > 0 Then
                 recurseControls(tF.Controls(q), 0)
             End If
         Next
@@ -566,6 +573,7 @@ Err:
                                     recurseControls(NewForm.Controls(q), lastIndex)
                                 End If
                             Next
+                            NewForm.Dispose()
                             NewForm = Nothing
                         End If
                     End If

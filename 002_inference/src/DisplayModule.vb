@@ -126,6 +126,7 @@ Module DisplayModule
                 End If
             End If
         Next
+        dx2.SelectedIndex = selectedValue - 1
         createChoiceCont = dx2
 
     End Function
@@ -194,19 +195,13 @@ Module DisplayModule
                 displayObject.height = (displayObject.preferredSize.height / 13 * 15) + 5
 
                 ' Word wrap is off, so text wider than the box (less a 45 px margin) gets a
-                ' horizontal scroll bar (ScrollBars value 1), with 20 px added for the bar. The
-                ' else branch removes the bar and the 20 px, so repeated calls do not keep growing
-                ' the height.
+                ' horizontal scroll bar (ScrollBars value 1), with 20 px added for the bar to the
+                ' height worked out above. Otherwise the bar is removed.
                 If displayObject.preferredSize.width > displayObject.width - 45 Then
-                    If displayObject.scrollbars <> 1 Then
-                        displayObject.scrollbars = 1
-                        displayObject.height = displayObject.height + 20
-                    End If
+                    displayObject.scrollbars = 1
+                    displayObject.height = displayObject.height + 20
                 Else
-                    If displayObject.scrollbars = 1 Then
-                        displayObject.scrollbars = 0
-                        displayObject.height = displayObject.height - 20
-                    End If
+                    displayObject.scrollbars = 0
                 End If
 
                 displayPanel.Controls.Add(displayObject)

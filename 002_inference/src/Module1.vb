@@ -197,6 +197,7 @@ Friend Module Module1
 
 
         End If
+        client.Dispose()
         Return returnedObject
     End Function
 

@@ -121,9 +121,8 @@ Public Class EditRules
         fileName = fileName1Text.Text
         fileContents = ruleText.Text
 
-        Dim curr = New System.IO.StreamWriter(fileName, False)
-        curr.Write(fileContents)
-        curr.Close()
+        ' WriteAllText closes the file even when the write fails.
+        System.IO.File.WriteAllText(fileName, fileContents)
         Dim y As Integer
         ' A negative saveMode marks a newly created file.
         If saveMode < 0 Then
@@ -218,9 +217,7 @@ Public Class EditRules
         End If
 
         ruleText.Focus()
-        ' Cut removes the selected match and places it on the clipboard. Paste then inserts the
-        ' replacement at the caret.
-        ruleText.Cut()
+        ' Paste puts the replacement in place of the selected match; the clipboard is left alone.
         ruleText.Paste(replaceText.Text)
         ' startSearch pointed just past the old match. Shifting it by the length difference keeps
         ' it just past the replacement: replacing "ab" with "xyz" moves it one position on.

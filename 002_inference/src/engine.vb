@@ -300,7 +300,8 @@ Imports System.Text
         If currentMode <> mode Or rulesChanged Then
             inference_LoadMe(mode)
         End If
-        currentMode = _mode
+        ' A load the user called off leaves the mode as it was.
+        If continueOK Then currentMode = _mode
         If mode = 1 And userType = 0 Then
             orulesString = Nothing
         End If
