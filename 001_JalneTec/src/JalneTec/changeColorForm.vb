@@ -81,7 +81,7 @@ Public Class changeColorForm
         systemInfo(4) = "Colors: " & color1 & "," & color2 & "," & color3
         Dim MINInfo() = Split(systemInfo(1), ChrW(30))
 
-        minimumCNF = Val(minCNFCombo.SelectedItem)
+        If minCNFCombo.SelectedIndex >= 0 Then minimumCNF = Val(minCNFCombo.SelectedItem)
         ' Only the part before the first ChrW(30) is kept. Anything after it is replaced by the
         ' new minimumCNF field.
         systemInfo(1) = MINInfo(0) & ChrW(30) & "minimumCNF:" & minimumCNF
