@@ -3,7 +3,7 @@ Imports System.Collections.Generic
 ''' Turns a written premise into tokens in reverse Polish order. For example, "a and (b or c)"
 ''' becomes a, b, c, or, and.
 ''' </summary>
-Module Module2
+Module ModuleRPN
 
     Public Function convertToLogicalRPN(ByVal premiseString As String) As String()
         ' Any error shows a message naming the method, and the function then returns Nothing.
