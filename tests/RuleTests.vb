@@ -37,7 +37,7 @@ Public Class RuleTests
         Ui.Watch()
         Kb.Load(Rules("<R> r1: if x > $limit then r = a"))
         Dim limit As inference.Classes.attribute = inference.Module1.attributeTable("LIMIT")
-        Assert.Equal(CInt(inference.anink.number), limit.valueType)
+        Assert.Equal(CInt(inference.dataType.number), limit.valueType)
         Kb.Load(Rules("<R> r1: if x > $5 then r = a"))
         Assert.Contains(Ui.Messages, Function(m) m.Contains("Attribute Name must not be numeric"))
     End Sub

@@ -171,7 +171,7 @@ Public Class Classes
                     End If
                     ' -99 marks an attribute the system fills itself, so it is never asked.
                     aVariable.displayObjectType = -99   'don't ask, the system will send it through formula
-                    aVariable.valueType = anink.number
+                    aVariable.valueType = dataType.number
                     attributeTable.Add(UCase(aVariable.name), aVariable)
                 Else
                     aVariable.displayObjectType = -99
@@ -308,14 +308,14 @@ L1:
                 ' A value beginning with "$" names another attribute or formula, so the premise
                 ' attribute is treated as a number.
                 If InStr(attributeValue, "$") = 1 Then
-                    attribute = New attribute(attributeName, errorMessage, anink.number)
+                    attribute = New attribute(attributeName, errorMessage, dataType.number)
                 Else
                     ' Range premises ("<=>" with "low,high") are numeric even though the value
                     ' text holds a comma.
                     If IsNumeric(attributeValue) Or relation = "<=>" Then
-                        attribute = New attribute(attributeName, errorMessage, anink.number)
+                        attribute = New attribute(attributeName, errorMessage, dataType.number)
                     Else
-                        attribute = New attribute(attributeName, errorMessage, anink.text)
+                        attribute = New attribute(attributeName, errorMessage, dataType.text)
                     End If
                 End If
 
@@ -350,7 +350,7 @@ L1:
                         ' Once a non-numeric value is seen, the attribute becomes text. Nothing
                         ' here changes it back to number.
                         If Not IsNumeric(attributeValue) And relation <> "<=>" Then
-                            attribute.valueType = anink.text
+                            attribute.valueType = dataType.text
                         End If
                     End If
                 End If
@@ -369,7 +369,7 @@ L1:
                     i = InStr(attributeValue, ",")
                     aVariable = attributeTable(UCase(Trim(Mid(attributeValue, 2, i - 2))))
                     If aVariable Is Nothing Then
-                        aVariable = New attribute(Trim(Mid(attributeValue, 2, i - 2)), errorMessage, anink.number)
+                        aVariable = New attribute(Trim(Mid(attributeValue, 2, i - 2)), errorMessage, dataType.number)
                         attributeTable.Add(UCase(aVariable.name), aVariable)
                     End If
                 Else
@@ -377,7 +377,7 @@ L1:
                     ' it in the table.
                     aVariable = attributeTable(UCase(Mid(attributeValue, 2)))
                     If aVariable Is Nothing Then
-                        aVariable = New attribute(Mid(attributeValue, 2), errorMessage, anink.number)
+                        aVariable = New attribute(Mid(attributeValue, 2), errorMessage, dataType.number)
                         attributeTable.Add(UCase(aVariable.name), aVariable)
                     End If
                 End If
@@ -410,7 +410,7 @@ L1:
             ' Ordering and range relations always compare as numbers, whatever type the caller
             ' passes.
             If relation = ">" Or relation = "<" Or relation = ">=" Or relation = "<=" Or relation = "<=>" Then
-                valueType = anink.number
+                valueType = dataType.number
             End If
             facts1.Add(attributeValue)
 
@@ -492,17 +492,17 @@ L1:
                 ' For a plain "$" reference, the comparison uses the referenced fact's values in
                 ' place of the literal.
                 If Not IsNumeric(facts1(0)) And relation <> "<=>" Then
-                    valueType = anink.text  ' change to text if the reference formula is a text value
+                    valueType = dataType.text  ' change to text if the reference formula is a text value
                 End If
 
                 If facts1.Count > 1 Then
-                    valueType = anink.text ' change to text if the formula is a list of values
+                    valueType = dataType.text ' change to text if the formula is a list of values
                 End If
             End If
 
             ' Numeric comparisons use only the first fact value. "<>" is true when any one input
             ' differs.
-            If valueType = anink.number Or valueType = anink.date Or valueType = anink.time Then
+            If valueType = dataType.number Or valueType = dataType.date Or valueType = dataType.time Then
                 For i = 0 To inputValues.Count - 1
                     inputValue = inputValues(i)
                     If relation = "=" Then
@@ -635,7 +635,7 @@ L0:
             Dim conclusionAttribute As attribute = attributeTable(UCase(conclusionVar))
 
             If conclusionAttribute Is Nothing Then
-                conclusionAttribute = New attribute(conclusionVar, errorMessage, anink.text)
+                conclusionAttribute = New attribute(conclusionVar, errorMessage, dataType.text)
                 ' Conclusion attributes are set by rules, so they are marked as never asked.
                 conclusionAttribute.displayObjectType = -99
                 attributeTable.Add(UCase(conclusionAttribute.name), conclusionAttribute)
@@ -976,7 +976,7 @@ L0:
                         End If
                         Dim aVariable As attribute = attributeTable(UCase(sarray(i)))
                         If aVariable Is Nothing Then
-                            aVariable = New attribute(sarray(i), errorMessage, anink.number)
+                            aVariable = New attribute(sarray(i), errorMessage, dataType.number)
                             If Len(errorMessage) > 0 Then
                                 GoTo L1
                             End If
