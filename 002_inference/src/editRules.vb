@@ -142,7 +142,7 @@ Public Class EditRules
 888:
         MsgBox(Me.Name + System.Reflection.MethodBase.GetCurrentMethod().Name + "::" + Err.Description)
     End Function
-    Private Sub fileName1Text_TextChanged(sender As Object, e As EventArgs) Handles fileName1Text.Click
+    Private Sub fileName1Text_Click(sender As Object, e As EventArgs) Handles fileName1Text.Click
         MsgBox("File Name: " & ControlChars.CrLf & fileName1Text.Text)
 
     End Sub

@@ -16,7 +16,7 @@ Public Class expandForm
     Sub setFileName(ByVal _fileName As String)
         fileName = _fileName
     End Sub
-    Private Sub expandControl_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub expandForm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         On Error GoTo Err_handler
         MaximizeBox = False
         MinimizeBox = False

@@ -126,7 +126,7 @@ Public Class changeColorForm
         tboxes(2).BackColor = Color.FromArgb(color3)
     End Sub
 
-    Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles exitButton.Click
+    Private Sub exitButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles exitButton.Click
         Me.Close()
     End Sub
 

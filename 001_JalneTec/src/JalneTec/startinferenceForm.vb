@@ -254,7 +254,7 @@ errtrap:
 888:    MsgBox(Me.Name & ":" & System.Reflection.MethodBase.GetCurrentMethod().Name & "::" & Err.Description)
     End Sub
 
-    Private Sub consultButton_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles consultButton.Click
+    Private Sub consultButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles consultButton.Click
         On Error GoTo errtrap
         If Len(rulesString) = 0 Then
             MsgBox("No knowledge base loaded")

@@ -40,7 +40,7 @@ Public Class consultControl
 
     End Sub
 
-    Private Sub consultForm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub consultControl_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim i As Integer
         On Error GoTo ERR_
         changeColors()
@@ -2635,9 +2635,9 @@ ERR_:
     End Sub
 
     ''' <summary>
-    ''' This runs on Click, despite its name. It shows the full heading text in a message box.
+    ''' Shows the full heading text in a message box.
     ''' </summary>
-    Private Sub Heading_TextChanged(ByVal sender As System.Object, _
+    Private Sub HeadingText_Click(ByVal sender As System.Object, _
             ByVal e As System.EventArgs) Handles HeadingText.Click
 
         If Len(Trim(HeadingText.Text)) > 0 Then
@@ -2664,7 +2664,7 @@ ERR_:
 
     End Sub
 
-    Private Sub objectiveCombo_SelectionChangeCommitted(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles objectiveCombo.SelectedValueChanged
+    Private Sub objectiveCombo_SelectedValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles objectiveCombo.SelectedValueChanged
         ToolTip1.SetToolTip(objectiveCombo, "Objective(s) for consultation.:" & _
         objectiveCombo.SelectedItem)
 
