@@ -307,33 +307,33 @@ Public Class Classparser
                             ' Element 0 is the value and each later element is a property. The
                             ' keyword may appear anywhere in the piece, e.g. "x = yes <p> cnf 80"
                             ' leaves "80" to be checked as numeric.
-                            Dim conclusiontionAtr() As String = Split(Trim(atr(1)), "<p>", , vbTextCompare) ' could contain <p>
-                            For m As Integer = 1 To UBound(conclusiontionAtr)
-                                If InStr(conclusiontionAtr(m), "cnf ", vbTextCompare) > 0 Then 'CNF 
-                                    conclusiontionAtr(m) = Replace(conclusiontionAtr(m), "cnf ", "", , , vbTextCompare)
-                                    If Not IsNumeric(conclusiontionAtr(m)) Then
+                            Dim conclusionAtr() As String = Split(Trim(atr(1)), "<p>", , vbTextCompare) ' could contain <p>
+                            For m As Integer = 1 To UBound(conclusionAtr)
+                                If InStr(conclusionAtr(m), "cnf ", vbTextCompare) > 0 Then 'CNF 
+                                    conclusionAtr(m) = Replace(conclusionAtr(m), "cnf ", "", , , vbTextCompare)
+                                    If Not IsNumeric(conclusionAtr(m)) Then
                                         MsgBox("CNF integer expected. at Rule:" & ruleno & ":" & ruleString)
                                         parseOK = False
                                         Return False
                                     End If
 
-                                ElseIf InStr(conclusiontionAtr(m), "file ", vbTextCompare) > 0 Then 'file, can not check 
-                                    conclusiontionAtr(m) = Replace(conclusiontionAtr(m), "file ", "", , , vbTextCompare)
-                                    If Len(Trim(conclusiontionAtr(m))) = 0 Then
+                                ElseIf InStr(conclusionAtr(m), "file ", vbTextCompare) > 0 Then 'file, can not check 
+                                    conclusionAtr(m) = Replace(conclusionAtr(m), "file ", "", , , vbTextCompare)
+                                    If Len(Trim(conclusionAtr(m))) = 0 Then
                                         MsgBox("File name expected." & ruleno & ":" & ruleString)
                                         parseOK = False
                                         Return False
                                     End If
-                                ElseIf InStr(conclusiontionAtr(m), "text ", vbTextCompare) > 0 Then 'text can not check 
-                                    conclusiontionAtr(m) = Replace(conclusiontionAtr(m), "text ", "", , , vbTextCompare)
-                                    If Len(Trim(conclusiontionAtr(m))) = 0 Then
+                                ElseIf InStr(conclusionAtr(m), "text ", vbTextCompare) > 0 Then 'text can not check 
+                                    conclusionAtr(m) = Replace(conclusionAtr(m), "text ", "", , , vbTextCompare)
+                                    If Len(Trim(conclusionAtr(m))) = 0 Then
                                         MsgBox("Text expected." & ruleno & ":" & ruleString)
                                         parseOK = False
                                         Return False
                                     End If
-                                ElseIf InStr(conclusiontionAtr(m), "Pscore ", vbTextCompare) <> 0 Then
-                                    conclusiontionAtr(m) = Replace(conclusiontionAtr(m), "pscore ", "", , , vbTextCompare)
-                                    If Len(Trim(conclusiontionAtr(m))) = 0 Or Not IsNumeric(conclusiontionAtr(m)) Then
+                                ElseIf InStr(conclusionAtr(m), "Pscore ", vbTextCompare) <> 0 Then
+                                    conclusionAtr(m) = Replace(conclusionAtr(m), "pscore ", "", , , vbTextCompare)
+                                    If Len(Trim(conclusionAtr(m))) = 0 Or Not IsNumeric(conclusionAtr(m)) Then
                                         MsgBox("Positive integer Pscore expected." & ruleno & ":" & ruleString)
                                         parseOK = False
                                         Return False
@@ -360,14 +360,14 @@ Public Class Classparser
                     parsError = ""
                     ' Classes.rule reports its errors through the ByRef parsError, and the rule is
                     ' listed only when that stays empty.
-                    Dim rult As New Classes.rule(temp, ruleno, ruleString, parsError)
+                    Dim newRule As New Classes.rule(temp, ruleno, ruleString, parsError)
 
                     If Len(parsError) > 0 Then
                         MsgBox("Error in rule: " & ruleno & ":" & ruleString & vbCrLf & parsError)
                         parseOK = False
                         Return False
                     Else
-                        ruleList.Items.Add(rult)
+                        ruleList.Items.Add(newRule)
                     End If
                 End If
             Next N1
@@ -416,7 +416,7 @@ L0:
                 rowx(N1) = Trim(rowx(N1))
                 If Len(rowx(N1)) > 0 Then
                     Dim pl As Integer = InStr(rowx(N1), "<P>", vbTextCompare)
-                    Dim tempCNF$ = ""
+                    Dim tempText$ = ""
                     cnfx = 100
                     If pl > 0 Then
                         Dim properties$ = Trim(Mid(rowx(N1), pl))
@@ -426,7 +426,7 @@ L0:
                         For N2 = 0 To UBound(spropertyX)
                             spropertyX(N2) = Trim(spropertyX(N2))
                             If UCase(Mid(spropertyX(N2), 1, 5)) = "TEXT " Then
-                                tempCNF = Trim(Mid(spropertyX(N2), 6))
+                                tempText = Trim(Mid(spropertyX(N2), 6))
                             ElseIf UCase(Mid(spropertyX(N2), 1, 4)) = "CNF " Then
                                 cnfx = Val(Mid(Trim(spropertyX(N2)), 5))
                                 ' CNF must lie between 10 and 100.
@@ -504,8 +504,8 @@ L0:
                             facts.assignedCNFs.Add(cnfx)
                             facts.sources.Add("(D)")
                         End If
-                        If Len(facts.elabText) > 0 And Len(tempCNF) > 0 Then facts.elabText = facts.elabText & " "
-                        facts.elabText = facts.elabText & tempCNF
+                        If Len(facts.elabText) > 0 And Len(tempText) > 0 Then facts.elabText = facts.elabText & " "
+                        facts.elabText = facts.elabText & tempText
 
                     Else
 
@@ -549,8 +549,8 @@ L0:
                             End If
 
                         Next
-                        If Len(facts.elabText) > 0 And Len(tempCNF) > 0 Then facts.elabText = facts.elabText & " "
-                        facts.elabText = facts.elabText & tempCNF
+                        If Len(facts.elabText) > 0 And Len(tempText) > 0 Then facts.elabText = facts.elabText & " "
+                        facts.elabText = facts.elabText & tempText
 
                     End If
 
@@ -597,17 +597,17 @@ L0:
                 rowx(N1) = Trim(rowx(N1))
                 If Len(rowx(N1)) > 0 Then
                     Dim pl As Integer = InStr(rowx(N1), "<P>", vbTextCompare)
-                    Dim tempCNF$ = ""
+                    Dim tempText$ = ""
                     If pl > 0 Then
                         ' pl + 3 skips "<P>". Only a TEXT property is allowed here, and Mid(…, 6)
                         ' drops "TEXT ".
-                        tempCNF = Trim(Mid(rowx(N1), pl + 3))
+                        tempText = Trim(Mid(rowx(N1), pl + 3))
                         rowx(N1) = Mid(rowx(N1), 1, pl - 1)
-                        If UCase(Mid(tempCNF, 1, 5)) <> "TEXT " Then
+                        If UCase(Mid(tempText, 1, 5)) <> "TEXT " Then
                             MsgBox("Unidentified Property in Formula:" & rowx(N1))
                             Return False
                         End If
-                        tempCNF = Mid(tempCNF, 6)
+                        tempText = Mid(tempText, 6)
 
                     End If
                     formNum = formNum + 1
@@ -639,12 +639,12 @@ L0:
                         ' -99 marks a formula result, and Defi rows reject attributes carrying it.
                         atbl.displayObjectType = -99 ' formula
                         atbl.valueType = 3 ' numeric
-                        atbl.elabText = tempCNF
+                        atbl.elabText = tempText
 
                         attributeTable.Add(UCase(atbl.name), atbl)
                     Else
                         atbl.displayObjectType = -99
-                        atbl.elabText = atbl.elabText & tempCNF
+                        atbl.elabText = atbl.elabText & tempText
                     End If
                     'collect the variables in the formula and add to attribute table if they do not exist there
                     For N2 = 0 To formula.variableList.Items.Count - 1
@@ -1256,8 +1256,8 @@ L1:
                 ' centroid entry has three "/" parts whose 2nd and 3rd are numeric, e.g. "a/1/2".
                 If tempList(3) <> "{" Or tempList(tempList.Count - 1) <> "}" Then Return "Error in Centroid Declaration in Formula:" & formNum
 
-                Dim BA$ = Mid(formula, ptr + 1, ptr1 - ptr - 1)
-                Dim ar() As String = Split(BA, ",")
+                Dim braceText$ = Mid(formula, ptr + 1, ptr1 - ptr - 1)
+                Dim ar() As String = Split(braceText, ",")
                 For N2 As Integer = 0 To UBound(ar)
                     Dim ctrd() As String = Split(ar(N2), "/")
                     If UBound(ctrd) <> 2 Then Return "Error in Graph Declaration in Formula:" & formNum
@@ -1273,8 +1273,8 @@ L1:
 
                 ' Graph points are x/y pairs with x never decreasing and at least two points, e.g.
                 ' "{0/0, 5/1, 10/0}".
-                Dim BA$ = Mid(formula, ptr + 1, ptr1 - ptr - 1)
-                Dim ar() As String = Split(Trim(BA), ",")
+                Dim braceText$ = Mid(formula, ptr + 1, ptr1 - ptr - 1)
+                Dim ar() As String = Split(Trim(braceText), ",")
                 Dim prvX As Single
                 Dim cntX As Integer
                 For N2 As Integer = 0 To UBound(ar)

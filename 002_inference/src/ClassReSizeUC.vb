@@ -19,7 +19,7 @@ Public Class ClassReSizeUC
     ''' slots hold other UserControls. The arrays from widths to fontSizes run in parallel, indexed
     ''' by top-level child position, while subControls is a flat list of all deeper controls.
     ''' </summary>
-    Structure orginalType
+    Structure originalType
         Dim formName As String
         Dim width As Integer
         Dim height As Integer
@@ -38,7 +38,7 @@ Public Class ClassReSizeUC
         Dim subControls() As subControlType
     End Structure
 
-    Public originalSizes() As orginalType
+    Public originalSizes() As originalType
 
     Private Sub reSizeSubControls(ByRef c As Control, ByVal targetIndex As Integer, ByVal startingIndex As Integer)
         'scale the subcontrols after scaling the container object/control 

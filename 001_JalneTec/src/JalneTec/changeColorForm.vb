@@ -62,10 +62,10 @@ Public Class changeColorForm
             tboxes(i).BorderStyle = Windows.Forms.BorderStyle.Fixed3D
         Next
 
-        Dim blah As TextBox = sender
+        Dim clickedBox As TextBox = sender
         ' The digit after "TextBox" in the clicked box's name becomes the index, so "TextBox1"
         ' gives 1. Renaming the boxes or reordering tboxes breaks this mapping.
-        selectedColorIndex = Val(Mid(blah.Name, 8, 1))
+        selectedColorIndex = Val(Mid(clickedBox.Name, 8, 1))
         tboxes(selectedColorIndex).BorderStyle = Windows.Forms.BorderStyle.FixedSingle
         Exit Sub
 888:

@@ -214,10 +214,10 @@ Public Class endUserForm
         ' Only users with a non-empty preselection are written, one "loginID Chr(31) preselection"
         ' per line.
         For i = 0 To UserList.Items.Count - 1
-            Dim fu As user = UserList.Items(i)
-            If Len(fu.preselection) > 0 Then
+            Dim oneUser As user = UserList.Items(i)
+            If Len(oneUser.preselection) > 0 Then
                 If Len(s) > 0 Then s = s & Chr(10)
-                s = s & fu.loginID & Chr(31) & fu.preselection
+                s = s & oneUser.loginID & Chr(31) & oneUser.preselection
             End If
         Next
         writer = New System.IO.StreamWriter(Application.StartupPath & _

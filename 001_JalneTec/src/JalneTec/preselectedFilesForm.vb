@@ -26,13 +26,13 @@ error1:
         If knowledgeList.SelectedIndex < 0 Then
             MsgBox("No selection")
         Else
-            fileName = CStr(knowledgeList.SelectedItem.bf)
+            fileName = CStr(knowledgeList.SelectedItem.fullName)
             If Not IO.File.Exists(fileName) Then
                 MsgBox("File does not exist. Inform Knowledge Engineer. / Admin to update.")
 
             Else
 
-                startInferenceForm.setPreSelectFile(CStr(knowledgeList.SelectedItem.bf))
+                startInferenceForm.setPreSelectFile(CStr(knowledgeList.SelectedItem.fullName))
                 Me.Close()
             End If
         End If
@@ -41,13 +41,13 @@ error1:
     Public Class fullFileName
         Public subdirectory As String
         Public fileName As String
-        Public bf As String
+        Public fullName As String
 
         Sub New(ByVal _fullFileName As String)
 
             fileName = Mid(_fullFileName, InStrRev(_fullFileName, "\") + 1)
             subdirectory = Mid(_fullFileName, 1, InStrRev(_fullFileName, "\"))
-            bf = _fullFileName
+            fullName = _fullFileName
 
         End Sub
 
