@@ -176,7 +176,7 @@ Module DisplayModule
     End Function
     Public Sub setDisplayPosition(ByRef displayPanel As System.Windows.Forms.Panel, ByRef displayObject As Object, ByVal displayObjectType As Integer, ByRef top As Integer, ByRef left As Integer, Optional ByRef attributex As Classes.attribute = Nothing)
         'This sub positions a question/answer on the screen automatically.
-        On Error GoTo err_Renamed
+        On Error GoTo errorHandler
         Select Case displayObjectType
             Case 0 'Question string
                 displayObject.Top = top
@@ -284,7 +284,7 @@ Module DisplayModule
         Exit Sub
 ' On any error the message is shown and the sub exits, so top and left may keep partly updated
 ' values.
-err_Renamed:
+errorHandler:
         MsgBox("ModuleDisplay:" & System.Reflection.MethodInfo.GetCurrentMethod().Name & "::" & Err.Description)
 
 
@@ -313,7 +313,7 @@ err_Renamed:
         Dim idx3 As Integer
         Dim currentConclusion As Classes.classConclusion
         Dim f As Boolean = True
-        On Error GoTo err_Renamed
+        On Error GoTo errorHandler
         'First, the questions and answers:
         For idx = 0 To answers.Items.Count - 1
             tA = CType(answers.Items.Item(idx), Classes.attribute)
@@ -480,7 +480,7 @@ err_Renamed:
         getCurrentFacts = "Conclusion based on: ((A)Answer (D)Defined (F)Formula (R:Number:label)Rule )" & vbCrLf & retStr
 
         Exit Function
-err_Renamed:
+errorHandler:
         MsgBox("ModuleDisplay:" & System.Reflection.MethodInfo.GetCurrentMethod().Name & "::" & Err.Description)
     End Function
 End Module

@@ -112,7 +112,7 @@ Module InferenceModule
 
         Exit Sub
 errorHandler:
-888:    MsgBox("ModuleInference:" + System.Reflection.MethodBase.GetCurrentMethod.Name + "::" + Err.Description)
+        MsgBox("ModuleInference:" + System.Reflection.MethodBase.GetCurrentMethod.Name + "::" + Err.Description)
     End Sub
 
     ''' <summary>
@@ -260,7 +260,7 @@ errorHandler:
 
         Exit Sub
 errorHandler:
-888:    MsgBox("ModuleInference:" + System.Reflection.MethodBase.GetCurrentMethod.Name + "::" + Err.Description)
+        MsgBox("ModuleInference:" + System.Reflection.MethodBase.GetCurrentMethod.Name + "::" + Err.Description)
     End Sub
 
     ''' <summary>
@@ -319,7 +319,6 @@ errorHandler:
 		Return 0
 
 errorHandler:
-888:
     End Function
 
     Private Function evaluatePremise2(ByRef premiseX As premise, ByRef attributey As attribute) As Boolean
@@ -473,7 +472,7 @@ errorHandler:
 
         Exit Sub
 errorHandler:
-888:    MsgBox("ModuleInference:" + System.Reflection.MethodBase.GetCurrentMethod.Name + "::" + Err.Description)
+        MsgBox("ModuleInference:" + System.Reflection.MethodBase.GetCurrentMethod.Name + "::" + Err.Description)
     End Sub
 
     Private Sub checkRule(ByRef rulex As rule)
@@ -528,7 +527,7 @@ errorHandler:
 
         Exit Sub
 errorHandler:
-888:    MsgBox("ModuleInference:" + System.Reflection.MethodBase.GetCurrentMethod.Name + "::" + Err.Description)
+        MsgBox("ModuleInference:" + System.Reflection.MethodBase.GetCurrentMethod.Name + "::" + Err.Description)
 
     End Sub
 
@@ -694,7 +693,7 @@ errorHandler:
         Return resultConclusion
 
 errorHandler:
-888:    MsgBox("ModuleInference:" + System.Reflection.MethodBase.GetCurrentMethod.Name + "::" + Err.Description)
+        MsgBox("ModuleInference:" + System.Reflection.MethodBase.GetCurrentMethod.Name + "::" + Err.Description)
     End Function
 
     Public Sub addConclusion(ByVal rulex As rule, ByRef conclusionx As classConclusion)
@@ -863,7 +862,7 @@ errorHandler:
 
         Exit Sub
 errorHandler:
-888:    MsgBox("ModuleInference:" + System.Reflection.MethodBase.GetCurrentMethod.Name + "::" + Err.Description)
+        MsgBox("ModuleInference:" + System.Reflection.MethodBase.GetCurrentMethod.Name + "::" + Err.Description)
     End Sub
 
     Private Sub updateCNFs()

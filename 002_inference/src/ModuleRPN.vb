@@ -70,7 +70,6 @@ Module ModuleRPN
 
         Return retArray
 L0:
-888:
         MsgBox("ModuleRPN:" & System.Reflection.MethodBase.GetCurrentMethod().Name & "::" & Err.Description)
     End Function
     'When defining precedence, symbols of greater number are higher priority
@@ -173,7 +172,6 @@ L0:
         Return numberStack
 
 L0:
-888:
         MsgBox("ModuleRPN:" & System.Reflection.MethodBase.GetCurrentMethod().Name & "::" & Err.Description)
     End Function
 

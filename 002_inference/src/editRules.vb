@@ -73,8 +73,6 @@ Public Class EditRules
         hardDisk = _hardDisk
         path = _path
         Exit Sub
-887:
-
 888:
         MsgBox(Me.Name + System.Reflection.MethodBase.GetCurrentMethod().Name + "::" + Err.Description)
     End Sub
@@ -86,8 +84,6 @@ Public Class EditRules
         End If
         Return RTFCompress(ruleText.Text)
         Exit Function
-887:
-
 888:
         MsgBox(Me.Name + System.Reflection.MethodBase.GetCurrentMethod().Name + "::" + Err.Description)
 
@@ -100,8 +96,6 @@ Public Class EditRules
 
         saveMode = _saveMode
         Return
-887:
-
     End Sub
 
 
@@ -137,8 +131,6 @@ Public Class EditRules
             Return ""
         End If
         Exit Function
-887:
-
 888:
         MsgBox(Me.Name + System.Reflection.MethodBase.GetCurrentMethod().Name + "::" + Err.Description)
     End Function
@@ -190,8 +182,6 @@ Public Class EditRules
 
 
         Exit Sub
-887:
-
 888:
         MsgBox(Me.Name + System.Reflection.MethodBase.GetCurrentMethod().Name + "::" + Err.Description)
 
@@ -226,8 +216,6 @@ Public Class EditRules
 
 
         Exit Sub
-887:
-
 888:
         MsgBox(Me.Name + System.Reflection.MethodBase.GetCurrentMethod().Name + "::" + Err.Description)
 
@@ -265,8 +253,6 @@ Public Class EditRules
         MsgBox("Number of replacements: " & count)
 
         Exit Sub
-887:
-
 888:
         MsgBox(Me.Name + System.Reflection.MethodBase.GetCurrentMethod().Name + "::" + Err.Description)
     End Sub

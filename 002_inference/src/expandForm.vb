@@ -45,7 +45,7 @@ Public Class expandForm
         End If
         Exit Sub
 Err_handler:
-888:    MsgBox(Name & ":" & System.Reflection.MethodInfo.GetCurrentMethod.Name & "::" & Err.Description)
+        MsgBox(Name & ":" & System.Reflection.MethodInfo.GetCurrentMethod.Name & "::" & Err.Description)
     End Sub
     Public Sub New(ByVal _fileName As String)
         MyBase.New()
@@ -92,7 +92,7 @@ Err_handler:
         Me.Close()
         Exit Sub
 Err_handler:
-888:    MsgBox(Name & ":" & System.Reflection.MethodInfo.GetCurrentMethod.Name & "::" & Err.Description)
+        MsgBox(Name & ":" & System.Reflection.MethodInfo.GetCurrentMethod.Name & "::" & Err.Description)
 
     End Sub
 

@@ -21,7 +21,6 @@ Module sRTFModule1
 
         Return
 L0:
-888:
         Err.Raise(Err.Number, , Err.Description)
     End Sub
 
@@ -50,7 +49,6 @@ L0:
         Dim outBytes As Byte() = _memoryStream.ToArray
         Return Convert.ToBase64String(outBytes)
 L0:
-888:
         MsgBox("sRTFModule:" & System.Reflection.MethodBase.GetCurrentMethod().Name & "::" & Err.Description)
     End Function
 
@@ -74,7 +72,6 @@ L0:
         Dim str As New StreamReader(_memoryStream)
         Return str.ReadToEnd()
 L0:
-888:
         MsgBox("sRTFModule:" & System.Reflection.MethodBase.GetCurrentMethod().Name & "::" & Err.Description)
     End Function
 End Module

@@ -72,7 +72,7 @@ Public Class startInferenceForm
 
         Exit Sub
 errtrap:
-888:    MsgBox(Me.Name & ":" & System.Reflection.MethodBase.GetCurrentMethod().Name & "::" & Err.Description)
+        MsgBox(Me.Name & ":" & System.Reflection.MethodBase.GetCurrentMethod().Name & "::" & Err.Description)
 
     End Sub
     Public Sub freezeButtons()
@@ -124,7 +124,7 @@ errtrap:
 
         Exit Sub
 errtrap:
-888:    MsgBox(Me.Name & ":" & System.Reflection.MethodBase.GetCurrentMethod().Name & "::" & Err.Description)
+        MsgBox(Me.Name & ":" & System.Reflection.MethodBase.GetCurrentMethod().Name & "::" & Err.Description)
 
 
     End Sub
@@ -186,7 +186,7 @@ errtrap:
         consultButton.Enabled = True
         Exit Sub
 errtrap:
-888:    MsgBox(Me.Name & ":" & System.Reflection.MethodBase.GetCurrentMethod().Name & "::" & Err.Description)
+        MsgBox(Me.Name & ":" & System.Reflection.MethodBase.GetCurrentMethod().Name & "::" & Err.Description)
         getRules.Enabled = True : systemCombo.Enabled = True : guideButton.Enabled = True : consultButton.Enabled = True
 
     End Sub
@@ -203,7 +203,7 @@ errtrap:
         saveCombo.Enabled = True
         Exit Sub
 errtrap:
-888:    MsgBox(Me.Name & ":" & System.Reflection.MethodBase.GetCurrentMethod().Name & "::" & Err.Description)
+        MsgBox(Me.Name & ":" & System.Reflection.MethodBase.GetCurrentMethod().Name & "::" & Err.Description)
     End Sub
 
     Private Sub saveButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles saveButton.Click
@@ -251,7 +251,7 @@ errtrap:
         End If
         Exit Sub
 errtrap:
-888:    MsgBox(Me.Name & ":" & System.Reflection.MethodBase.GetCurrentMethod().Name & "::" & Err.Description)
+        MsgBox(Me.Name & ":" & System.Reflection.MethodBase.GetCurrentMethod().Name & "::" & Err.Description)
     End Sub
 
     Private Sub consultButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles consultButton.Click
@@ -266,7 +266,7 @@ errtrap:
         saveCombo.Enabled = False
         Exit Sub
 errtrap:
-888:    MsgBox(Me.Name & ":" & System.Reflection.MethodBase.GetCurrentMethod().Name & "::" & Err.Description)
+        MsgBox(Me.Name & ":" & System.Reflection.MethodBase.GetCurrentMethod().Name & "::" & Err.Description)
 
     End Sub
 
@@ -411,7 +411,7 @@ errtrap:
         MsgBox("Conversion finished.")
         Exit Sub
 errTrap:
-888:    MsgBox(Me.Name & ":" & System.Reflection.MethodBase.GetCurrentMethod().Name & "::" & Err.Description)
+        MsgBox(Me.Name & ":" & System.Reflection.MethodBase.GetCurrentMethod().Name & "::" & Err.Description)
         If sW IsNot Nothing Then sW.Close()
 
     End Sub
@@ -462,7 +462,7 @@ errTrap:
 
         Exit Sub
 errTrap:
-888:    MsgBox(Err.Description)
+        MsgBox(Err.Description)
     End Sub
     Private Sub systemCombo_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles systemCombo.SelectedIndexChanged
         On Error GoTo errtrap
@@ -523,7 +523,7 @@ errTrap:
 
         Exit Sub
 errtrap:
-888:    MsgBox(Me.Name & ":" & System.Reflection.MethodBase.GetCurrentMethod().Name & "::" & Err.Description)
+        MsgBox(Me.Name & ":" & System.Reflection.MethodBase.GetCurrentMethod().Name & "::" & Err.Description)
 
     End Sub
 
@@ -537,7 +537,7 @@ errtrap:
         thrd = Process.Start(Application.StartupPath & "\JalneTec-Userguide.pdf")
         Exit Sub
 errtrap:
-888:    MsgBox(Me.Name & ":" & System.Reflection.MethodBase.GetCurrentMethod().Name & "::" & Err.Description)
+        MsgBox(Me.Name & ":" & System.Reflection.MethodBase.GetCurrentMethod().Name & "::" & Err.Description)
 
     End Sub
 

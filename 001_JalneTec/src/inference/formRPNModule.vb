@@ -181,7 +181,6 @@ Module formRPNModule
             End If
         Next
         'now evaluate list to return a numeric value.
-666:
         ' On any unresolved name the formula is not evaluated and 0 is returned with errorMessage
         ' set.
         If Not returnFlag Then
