@@ -34,7 +34,7 @@ Module InferenceModule
         Do While (newfactAdded Or newFactsChanged)
 
             For i = startFact To facts.Items.Count - 1
-                attributey = DirectCast(attributeTable(UCase(DirectCast(facts.Items.Item(i), Object).name)), attribute)
+                attributey = DirectCast(attributeTable(UCase(facts.Items.Item(i).name)), attribute)
                 With attributey.plist
                     ' The loop starts at 1, so entry 0 of plist is never read. The same holds for
                     ' fList and rlist below.
@@ -131,21 +131,21 @@ errorHandler:
         ' The loop runs only once a previous run has filled previousAnswers or NonAnswers.
         Do While (aIndex <= answers.Items.Count - 1) And (previousFactsChanged = False) And (previousAnswers.Items.Count > 0 Or NonAnswers.Items.Count > 0)
 
-            If CObj(answers.Items.Item(aIndex)).answered = 1 Then
-                fIndex = NonAnswers.FindStringExact(CObj(answers.Items.Item(aIndex)).name)		'New in Fact Base
+            If answers.Items.Item(aIndex).answered = 1 Then
+                fIndex = NonAnswers.FindStringExact(answers.Items.Item(aIndex).name)		'New in Fact Base
                 If fIndex >= 0 Then
                     previousFactsChanged = True
                 Else
-                    fIndex = previousAnswers.FindStringExact(CObj(answers.Items.Item(aIndex)).name)				'Change in answers
+                    fIndex = previousAnswers.FindStringExact(answers.Items.Item(aIndex).name)				'Change in answers
                     If fIndex >= 0 Then
 
-                        If CObj(CObj(answers.Items.Item(aIndex)).values).count <> CObj(CObj(previousAnswers.Items.Item(fIndex)).values).count Then
+                        If answers.Items.Item(aIndex).values.count <> previousAnswers.Items.Item(fIndex).values.count Then
                             previousFactsChanged = True
                         End If
                         Dim jcount As Integer
                         jcount = 0
-                        Do While (jcount <= CObj(CObj(answers.Items.Item(aIndex)).values).count - 1) And (previousFactsChanged = False)
-                            If CObj(answers.Items.Item(aIndex)).values(jcount) <> CObj(previousAnswers.Items.Item(fIndex)).values(jcount) Then           'different, someone changed the basic attributes!!!
+                        Do While (jcount <= answers.Items.Item(aIndex).values.count - 1) And (previousFactsChanged = False)
+                            If answers.Items.Item(aIndex).values(jcount) <> previousAnswers.Items.Item(fIndex).values(jcount) Then           'different, someone changed the basic attributes!!!
                                 previousFactsChanged = True
                             End If
                             jcount = jcount + 1
@@ -153,7 +153,7 @@ errorHandler:
                     End If
                 End If
             Else
-                fIndex = facts.FindStringExact(CObj(answers.Items.Item(aIndex)).name)	'New Fact
+                fIndex = facts.FindStringExact(answers.Items.Item(aIndex).name)	'New Fact
                 If fIndex >= 0 Then
                     previousFactsChanged = True
                 End If
@@ -218,7 +218,7 @@ errorHandler:
         facts.Items.Clear()
         For i = 0 To origFacts.Items.Count - 1
             facts.Items.Add(origFacts.Items.Item(i))
-            attrib1 = CType(attributeTable(UCase(DirectCast(origFacts.Items.Item(i), Object).name)), attribute)
+            attrib1 = CType(attributeTable(UCase(origFacts.Items.Item(i).name)), attribute)
             If Not attrib1 Is Nothing Then
                 attrib1 = CType(facts.Items.Item(facts.Items.Count - 1), attribute)
             End If
@@ -226,15 +226,15 @@ errorHandler:
 
         If previousFactsChanged Then
             For i = 0 To previousAnswers.Items.Count - 1
-                attributey = CType(attributeTable(UCase(DirectCast(previousAnswers.Items.Item(i), Object).name)), attribute)
+                attributey = CType(attributeTable(UCase(previousAnswers.Items.Item(i).name)), attribute)
                 If Not attributey Is Nothing Then
                     attributey.values.Clear()
                     attributey.assignedCNFs.Clear()
                     attributey.sources.Clear()
-                    For jcount = 0 To DirectCast(previousAnswers.Items.Item(i), Object).values.count - 1
-                        attributey.values.Add(DirectCast(previousAnswers.Items.Item(i), Object).values(jcount))
-                        attributey.assignedCNFs.Add(DirectCast(previousAnswers.Items.Item(i), Object).assignedcnfs(jcount))
-                        attributey.sources.Add(DirectCast(previousAnswers.Items.Item(i), Object).sources(jcount))
+                    For jcount = 0 To previousAnswers.Items.Item(i).values.count - 1
+                        attributey.values.Add(previousAnswers.Items.Item(i).values(jcount))
+                        attributey.assignedCNFs.Add(previousAnswers.Items.Item(i).assignedcnfs(jcount))
+                        attributey.sources.Add(previousAnswers.Items.Item(i).sources(jcount))
                     Next jcount
                     facts.Items.Add(attributey)
                 Else
@@ -284,15 +284,15 @@ errorHandler:
 		End If
 
 		For ansIndex = 0 To answers.Items.Count - 1
-			If CObj(answers.Items.Item(ansIndex)).answered = 1 Then
+			If answers.Items.Item(ansIndex).answered = 1 Then
 
 				init = False
 				' previousAnswers is what checkPreviousAnswers compares against on the next call.
-				previousAnswers.Items.Add(CObj(answers.Items.Item(ansIndex)).clonecopy)
+				previousAnswers.Items.Add(answers.Items.Item(ansIndex).clonecopy)
 				attributey = DirectCast(answers.Items.Item(ansIndex),attribute)
 				' The attributeTable entry is preferred over the answer object. The answer object
 				' is registered only when no entry exists.
-				attributey = CType(attributeTable(UCase(DirectCast(answers.Items.Item(ansIndex), Object).name)), attribute)
+				attributey = CType(attributeTable(UCase(answers.Items.Item(ansIndex).name)), attribute)
 				If attributey Is Nothing Then
 					attributey = DirectCast(answers.Items.Item(ansIndex), attribute)
 					attributeTable.Add(UCase(attributey.name), attributey)
@@ -309,7 +309,7 @@ errorHandler:
 			Else
 				' Unanswered items leave facts, so rules see them as missing.
 				NonAnswers.Items.Add(answers.Items.Item(ansIndex))
-				findex = facts.FindStringExact(CObj(answers.Items.Item(ansIndex)).name)
+				findex = facts.FindStringExact(answers.Items.Item(ansIndex).name)
 				If findex >= 0 Then
 					facts.Items.RemoveAt(findex)
 				End If
@@ -354,7 +354,7 @@ errorHandler:
             ' A missing value leaves satisfied unchanged so the premise is evaluated again later.
             ' Backward mode treats the premise as false and forward mode as true.
             If missingValue Then
-                If CType(mode, Integer) = 0 Then
+                If mode = 0 Then
                     Return False
                 Else
                     Return True
@@ -368,7 +368,7 @@ errorHandler:
             End If
         Else
             missingValue = True
-            If CType(mode, Integer) = 0 Then
+            If mode = 0 Then
                 Return False
             Else
                 Return True
@@ -564,7 +564,7 @@ errorHandler:
         ' "1 2 and 3 or" means (p1 and p2) or p3. A malformed expression makes Pop run on an empty
         ' stack, which throws and sends control to the error handler, so the function returns
         ' False.
-        For index = 0 To CType(UBound(focusRule.premiseStrings), Int32)
+        For index = 0 To UBound(focusRule.premiseStrings)
             rulePremise = focusRule.premiseStrings(index)
 
             If LCase(rulePremise) = "and" Then
@@ -649,7 +649,7 @@ errorHandler:
                             pResult = evaluatePremise(premisex, mode, missingValue)
                         Else
                             missingValue = True
-                            If CInt(mode) = 0 Then
+                            If mode = 0 Then
                                 pResult = False
                             Else
                                 pResult = True
@@ -660,7 +660,7 @@ errorHandler:
                 End If
 
                 If pResult Then
-                    If CInt(mode) = 0 Then
+                    If mode = 0 Then
                         stackMatch.Push(stackConclusionCNF)
                     Else
                         ' Forward mode only tests whether the rule could hold, so every true
@@ -678,7 +678,7 @@ errorHandler:
         resultConclusion = valueStack.pop
         knownMatch = stackMatch.pop
 
-        If CInt(mode) = 0 Then
+        If mode = 0 Then
             ' Conclusion certainty is the rule's certainty scaled by each conclusion's cnf. With
             ' 60 and 90 the result is 54. It is set only in backward mode and only when the
             ' certainty is above 0.
@@ -752,7 +752,7 @@ errorHandler:
                     ' from its sources. This stops the same rule compounding its own CF when
                     ' updateCNFs runs it again.
                     If Not (InStr(attributex.sources.Item(stackCNF), "R:" & CType(rulex.ruleNumber, String) & ":") > 0) Then           'Combine
-                        j = CType(Val((attributex.assignedCNFs(stackCNF))), Int32)
+                        j = CType(Val(attributex.assignedCNFs(stackCNF)), Int32)
                         newCF = CType(Val(conclusionx.calculatedCNF), Int32)
                         Dim a As Single
                         Dim b As Integer

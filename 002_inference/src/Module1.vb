@@ -135,7 +135,6 @@ Friend Module Module1
         Dim returnedObject As Object = Nothing
         Dim browser As WebBrowser = Nothing
 
-        Dim linkAddress As String = fileName
         Dim client As New WebClient
         'use codes in fileTypeList
 
@@ -186,7 +185,7 @@ Friend Module Module1
                 Dim txtData As Byte()
                 Dim txtEncoding As UTF8Encoding
 
-                txtData = client.DownloadData(linkAddress)
+                txtData = client.DownloadData(fileName)
                 txtEncoding = New UTF8Encoding()
                 ' Content that is not valid RTF makes this assignment throw ArgumentException.
                 rtfBox.Rtf = txtEncoding.GetString(txtData)

@@ -122,9 +122,6 @@ Imports System.Text
     End Sub
 
     Sub setFileTypes(ByVal fileTypeString As String)
-        Dim name As String
-        Dim binaryFile As Integer
-        Dim asciiFile As Integer
         Dim til() As String
         Dim til2() As String
         Dim i As Integer

@@ -40,7 +40,7 @@ Public Class expandForm
         If Not (d Is Nothing) Then
             Panel1.Controls.Add(d)
         Else
-            Dim pp As Process = System.Diagnostics.Process.Start(fileName)
+            System.Diagnostics.Process.Start(fileName)
             Me.Close()
         End If
         Exit Sub
@@ -88,7 +88,7 @@ Err_handler:
 
     Private Sub viewButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles viewButton.Click
         On Error GoTo Err_handler
-        Dim pp As Process = System.Diagnostics.Process.Start(fileName)
+        System.Diagnostics.Process.Start(fileName)
         Me.Close()
         Exit Sub
 Err_handler:

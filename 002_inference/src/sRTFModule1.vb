@@ -34,7 +34,7 @@ L0:
         On Error GoTo L0
         'add the byte array to the Memory stream.
         Dim inputBytes As Byte() = System.Text.Encoding.UTF8.GetBytes(strInput)
-        Dim _memStream As New MemoryStream((inputBytes))
+        Dim _memStream As New MemoryStream(inputBytes)
         'compress and output to _outZStream
         _memStream.Position = 0
 
@@ -58,7 +58,7 @@ L0:
         On Error GoTo L0
         'decompress and output to _outZStream
         Dim inputBytes As Byte() = System.Convert.FromBase64String(strInput)
-        Dim _memStream As New MemoryStream((inputBytes))
+        Dim _memStream As New MemoryStream(inputBytes)
         _memStream.Position = 0
 
 

@@ -31,11 +31,10 @@ Public Class aboutForm
 
     Private Sub enquiryButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles enquiryButton.Click
         On Error GoTo 888
-        Dim proc As Process = System.Diagnostics.Process.Start("http://www.vendorsite.example/mivirex")
+        System.Diagnostics.Process.Start("http://www.vendorsite.example/mivirex")
         Exit Sub
 888:
-        Dim str As String = Me.Name & ":" & System.Reflection.MethodBase.GetCurrentMethod.Name & "::" & Err.Description
-        MsgBox(str)
+        MsgBox(Me.Name & ":" & System.Reflection.MethodBase.GetCurrentMethod.Name & "::" & Err.Description)
     End Sub
 
     Private Sub RegisterButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RegisterButton.Click

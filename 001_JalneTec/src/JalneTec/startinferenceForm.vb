@@ -531,10 +531,9 @@ errtrap:
         On Error GoTo errtrap
         Dim nI As Integer = MsgBox("See User Guide PDF file (Y/N)?", MsgBoxStyle.YesNo)
         If nI = vbNo Then Exit Sub
-        Dim thrd As Process
         ' This opens the PDF with its associated program. If the file is missing, the error
         ' handler shows the message.
-        thrd = Process.Start(Application.StartupPath & "\JalneTec-Userguide.pdf")
+        Process.Start(Application.StartupPath & "\JalneTec-Userguide.pdf")
         Exit Sub
 errtrap:
         MsgBox(Me.Name & ":" & System.Reflection.MethodBase.GetCurrentMethod().Name & "::" & Err.Description)

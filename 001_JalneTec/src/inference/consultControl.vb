@@ -244,7 +244,7 @@ ERR_:
             temButton.Dispose()
             displayobj.Dispose()
         Else
-            Dim myProcess As Process = System.Diagnostics.Process.Start(startFileName)
+            System.Diagnostics.Process.Start(startFileName)
         End If
 
 
@@ -2585,7 +2585,7 @@ ERR_:
         Dim entryBox As TextBox = valueBar.Tag
         ' Setting Text raises updateScroll, which assigns the same Value back. A programmatic
         ' Value change does not raise Scroll, so the two handlers do not loop.
-        entryBox.Text = CInt(valueBar.Value)
+        entryBox.Text = valueBar.Value
     End Sub
 
     Private Sub errorCheckTextBox(ByVal sender As System.Object, ByVal e As EventArgs)
