@@ -185,7 +185,7 @@ Module DisplayModule
                 displayObject.readOnly = True
                 displayObject.backcolor = System.Drawing.Color.FromArgb(color1)
                 displayObject.forecolor = System.Drawing.Color.FromArgb(255, System.Drawing.Color.FromArgb(&H80FF&))
-                displayObject.borderStyle = 0
+                displayObject.borderStyle = BorderStyle.None
                 displayObject.wordwrap = False
 
                 'translate the <nl> into the crlf:
@@ -195,13 +195,13 @@ Module DisplayModule
                 displayObject.height = (displayObject.preferredSize.height / 13 * 15) + 5
 
                 ' Word wrap is off, so text wider than the box (less a 45 px margin) gets a
-                ' horizontal scroll bar (ScrollBars value 1), with 20 px added for the bar to the
+                ' horizontal scroll bar, with 20 px added for the bar to the
                 ' height worked out above. Otherwise the bar is removed.
                 If displayObject.preferredSize.width > displayObject.width - 45 Then
-                    displayObject.scrollbars = 1
+                    displayObject.scrollbars = ScrollBars.Horizontal
                     displayObject.height = displayObject.height + 20
                 Else
-                    displayObject.scrollbars = 0
+                    displayObject.scrollbars = ScrollBars.None
                 End If
 
                 displayPanel.Controls.Add(displayObject)

@@ -154,9 +154,9 @@ Public Class EditRules
         End If
         Dim y As Integer
         If (startSearch < 1) Then startSearch = 1
-        ' Compare mode 1 makes the search ignore case. InStr is 1-based, so a match at the start
+        ' CompareMethod.Text makes the search ignore case. InStr is 1-based, so a match at the start
         ' returns 1 and the caret index below is y - 1.
-        y = InStr(startSearch, ruleText.Text, findText.Text, 1)
+        y = InStr(startSearch, ruleText.Text, findText.Text, CompareMethod.Text)
         If y > 0 Then
             ruleText.SelectionStart = y - 1
 
@@ -169,7 +169,7 @@ Public Class EditRules
         Else
             ' Nothing after startSearch, so search again from the top. If a match exists there,
             ' the repeated click finds it, which gives wrap-around without looping forever.
-            y = InStr(1, ruleText.Text, findText.Text, 1)
+            y = InStr(1, ruleText.Text, findText.Text, CompareMethod.Text)
             startSearch = 1
             If y > 0 Then
                 findTextButton.PerformClick()
@@ -239,14 +239,14 @@ Public Class EditRules
         End If
 
         Dim myStrings() As String
-        myStrings = Split(ruleText.Text, findText.Text, -1, 1)
+        myStrings = Split(ruleText.Text, findText.Text, -1, CompareMethod.Text)
 
         ' Split gives one more piece than there are matches, so UBound is the match count: "a,b,c"
         ' split on "," gives UBound 2. It is counted before Replace changes the text.
         count = UBound(myStrings, 1)
 
-        ' Start 1, count -1 and compare 1 replace every match, ignoring case.
-        ruleText.Text = Replace(ruleText.Text, findText.Text, replaceText.Text, 1, -1, 1)
+        ' Start 1, count -1 and CompareMethod.Text replace every match, ignoring case.
+        ruleText.Text = Replace(ruleText.Text, findText.Text, replaceText.Text, 1, -1, CompareMethod.Text)
 
         myStrings = Nothing
 
