@@ -1179,10 +1179,6 @@ ERR_:
         If CompleteCombo.SelectedIndex = 0 Then
             If objectiveCombo.Items.Count > 1 Then
                 If objectiveCombo.SelectedIndex = 0 Then
-                    ' The two Dim statements mark the loop-local offsetLeft and actHeightLeft
-                    ' values. A local declared inside a VB loop body without an initializer keeps
-                    ' its value from the previous pass. That is why the offsets are set back to 0
-                    ' at the end of each row.
                     Dim i As Integer = 1
                     Dim allConcluded As Boolean = True
                     While i <= objectiveCombo.Items.Count - 1 And allConcluded
@@ -1359,6 +1355,10 @@ ERR_:
 
             Dim attribute As Classes.attribute = displayedQuestions.Items(i)
 
+            ' The two Dim statements mark the loop-local offsetLeft and actHeightLeft
+            ' values. A local declared inside a VB loop body without an initializer keeps
+            ' its value from the previous pass. That is why the offsets are set back to 0
+            ' at the end of each row.
             Dim offsetLeft As Integer, actHeightLeft As Integer
 
             Dim offsetRight As Integer, actHeightRight As Integer
