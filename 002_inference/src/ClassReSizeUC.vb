@@ -493,8 +493,6 @@ Err:
     End Sub
     Public Sub recordOriginalSizes(ByRef tF As UserControl)
         ' store main objects current sizes
-        Dim subforms As New List(Of Form)
-        Dim fType As Type = Type.GetType("System.Windows.Forms.Form")
         originalSizesloaded = True
         ReDim originalSizes(0)
         originalSizes(0).width = tF.Width

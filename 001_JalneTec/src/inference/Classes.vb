@@ -286,8 +286,6 @@ L1:
         Public match As Int16 = 100 'partial match value = 0 for no match 100 for full match
         Public satisfied As Int16 = 0
         Sub New(ByVal _attributeName As String, ByVal _relation As String, ByVal _attributeValue As String, ByRef errorMessage As String)
-            Dim ops As String() = {"^", "+", "-", "*", "/", "%"}
-
             attributeName = _attributeName
             attributeValue = _attributeValue
             relation = _relation
@@ -828,7 +826,7 @@ L0:
             Return False
         End Function
         Overrides Function ToString() As String 'provided so I can override the tostring functonality
-            Return CStr(name)
+            Return name
         End Function
         Public Function ShallowCopy() As attribute
             Return Me.MemberwiseClone()

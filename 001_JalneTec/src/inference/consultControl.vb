@@ -2399,9 +2399,6 @@ ERR_:
 
     Private Sub elaborate(ByVal sender As System.Object, ByVal e As System.EventArgs)
 
-        Dim ws As WebBrowser = Nothing
-        Dim acro As PictureBox = Nothing
-        Dim textb As TextBox = Nothing
         Dim found As Boolean = True
 
         On Error GoTo ERR_
@@ -2501,11 +2498,7 @@ ERR_:
 
     Private Sub displayFile(ByRef fileNameObject As Classes.fileNameClass, ByVal e As EventArgs)
 
-        Dim ws As WebBrowser = Nothing
-        Dim acro As PictureBox = Nothing
-        Dim textb As TextBox = Nothing
-        Dim textR As RichTextBox = Nothing
-        Dim holder As Object = Nothing, holderHeight As Integer, holderWidth As Integer
+        Dim holder As Object = Nothing
 
         On Error GoTo ERR_
         Dim fileName As String = fileNameObject.fullFileName
