@@ -4,75 +4,75 @@ Option Explicit On
 Module DisplayModule
 
     Public Function createDiscreteCombo(ByRef attributex As Classes.attribute, ByVal w As Integer, ByVal h As Integer) As System.Windows.Forms.ComboBox
-        Dim dx2 As New System.Windows.Forms.ComboBox
-        dx2.Name = attributex.name & ":ComboBox"
+        Dim newControl As New System.Windows.Forms.ComboBox
+        newControl.Name = attributex.name & ":ComboBox"
         If attributex.locked Then
-            dx2.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+            newControl.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         End If
         ' Index 0 is the "--" placeholder, so value-set item idx appears at idx + 1. selectedValue
         ' 0 leaves the placeholder selected when nothing matches.
-        dx2.Items.Add("--")
-        Dim axv As System.Windows.Forms.ListBox
-        axv = attributex.valueSet
+        newControl.Items.Add("--")
+        Dim valueSet As System.Windows.Forms.ListBox
+        valueSet = attributex.valueSet
         Dim selectedValue As Integer
         selectedValue = 0
 
 
         Dim idx As Integer
-        For idx = 0 To axv.Items.Count - 1
-            dx2.Items.Add(Trim(axv.Items.Item(idx)))
+        For idx = 0 To valueSet.Items.Count - 1
+            newControl.Items.Add(Trim(valueSet.Items.Item(idx)))
             ' Only the first current value is matched, ignoring case. If several items match, the
             ' last one wins.
             If attributex.values.Count > 0 Then
-                If UCase(axv.Items.Item(idx)) = UCase(attributex.values.Item(0)) Then
+                If UCase(valueSet.Items.Item(idx)) = UCase(attributex.values.Item(0)) Then
                     selectedValue = idx + 1
                 End If
             End If
         Next
-        dx2.Width = w * currentZoomsize
-        dx2.Height = h
-        dx2.SelectedIndex = selectedValue
-        createDiscreteCombo = dx2
+        newControl.Width = w * currentZoomsize
+        newControl.Height = h
+        newControl.SelectedIndex = selectedValue
+        createDiscreteCombo = newControl
 
     End Function
     Public Function createDiscreteListBox(ByRef attributex As Classes.attribute, ByVal w As Integer, ByVal h As Integer) As System.Windows.Forms.ListBox
-        Dim dx2 As New System.Windows.Forms.ListBox
-        dx2.Name = attributex.name & ":ListBox"
+        Dim newControl As New System.Windows.Forms.ListBox
+        newControl.Name = attributex.name & ":ListBox"
         ' In MultiSimple mode, setting SelectedIndex adds to the selection, so every current value
         ' found in the list ends up selected.
-        dx2.SelectionMode = System.Windows.Forms.SelectionMode.MultiSimple
-        dx2.Width = w * currentZoomsize
-        dx2.Height = h
-        dx2.Items.Add("--")
-        Dim axv As System.Windows.Forms.ListBox = attributex.valueSet
+        newControl.SelectionMode = System.Windows.Forms.SelectionMode.MultiSimple
+        newControl.Width = w * currentZoomsize
+        newControl.Height = h
+        newControl.Items.Add("--")
+        Dim valueSet As System.Windows.Forms.ListBox = attributex.valueSet
         Dim selectedValue As Integer = 0
         Dim idx As Integer
         Dim itemIdx As Integer
 
-        For idx = 0 To axv.Items.Count - 1
-            dx2.Items.Add(Trim(axv.Items.Item(idx)))
+        For idx = 0 To valueSet.Items.Count - 1
+            newControl.Items.Add(Trim(valueSet.Items.Item(idx)))
         Next
 
         For idx = 0 To attributex.values.Count - 1
             ' This is an exact text match after trimming; values not in the list are skipped.
-            itemIdx = dx2.FindStringExact(Trim(attributex.values.Item(idx)))
+            itemIdx = newControl.FindStringExact(Trim(attributex.values.Item(idx)))
             If itemIdx >= 0 Then
-                dx2.SelectedIndex = itemIdx
+                newControl.SelectedIndex = itemIdx
             End If
         Next idx
-        createDiscreteListBox = dx2
+        createDiscreteListBox = newControl
 
     End Function
     Public Function createTextBox(ByRef attributex As Classes.attribute, ByVal w As Integer, ByVal h As Integer) As System.Windows.Forms.TextBox
-        Dim dx2 As New System.Windows.Forms.TextBox
-        dx2.Name = attributex.name & ":TextBox"
-        dx2.Width = w * currentZoomsize
-        dx2.Height = h
-        createTextBox = dx2
+        Dim newControl As New System.Windows.Forms.TextBox
+        newControl.Name = attributex.name & ":TextBox"
+        newControl.Width = w * currentZoomsize
+        newControl.Height = h
+        createTextBox = newControl
     End Function
     Public Function createScrollbar(ByRef attributex As Classes.attribute, ByVal w As Integer, ByVal h As Integer) As System.Windows.Forms.HScrollBar
-        Dim dx2 As New System.Windows.Forms.HScrollBar
-        dx2.Minimum = attributex.sllimit
+        Dim newControl As New System.Windows.Forms.HScrollBar
+        newControl.Minimum = attributex.sllimit
         Dim largeChange As Integer
         ' The Integer assignment rounds half to even; a range of 25 gives 2.5, stored as 2. Ranges
         ' under 5 round to 0 and are raised to 1.
@@ -83,96 +83,96 @@ Module DisplayModule
         ' A scroll bar's highest user-reachable value is Maximum - LargeChange + 1, so this makes
         ' the thumb reach exactly suLimit. For example, limits 0..100 give LargeChange 10, Maximum
         ' 109 and SmallChange 1.
-        dx2.Maximum = attributex.suLimit - 1 + largeChange
-        dx2.LargeChange = largeChange
+        newControl.Maximum = attributex.suLimit - 1 + largeChange
+        newControl.LargeChange = largeChange
         ' SmallChange is a tenth of LargeChange only when that exceeds 1; otherwise it is 1.
         If largeChange / 10 > 1 Then
-            dx2.SmallChange = largeChange / 10
+            newControl.SmallChange = largeChange / 10
         Else
-            dx2.SmallChange = 1
+            newControl.SmallChange = 1
         End If
-        dx2.Name = attributex.name & ":HScrollBar"
-        dx2.Width = w * currentZoomsize
-        dx2.Height = h
-        createScrollbar = dx2
+        newControl.Name = attributex.name & ":HScrollBar"
+        newControl.Width = w * currentZoomsize
+        newControl.Height = h
+        createScrollbar = newControl
     End Function
     Public Function createScrollBarTextBox(ByRef attributex As Classes.attribute, ByVal w As Integer, ByVal h As Integer) As System.Windows.Forms.TextBox
-        Dim dx2 As New System.Windows.Forms.TextBox
-        dx2.Name = attributex.name & ":ScrollBarTextBox"
-        dx2.Width = w * currentZoomsize
-        dx2.Height = h
-        createScrollBarTextBox = dx2
+        Dim newControl As New System.Windows.Forms.TextBox
+        newControl.Name = attributex.name & ":ScrollBarTextBox"
+        newControl.Width = w * currentZoomsize
+        newControl.Height = h
+        createScrollBarTextBox = newControl
     End Function
     Public Function createChoiceCont(ByRef attributex As Classes.attribute, ByVal w As Integer, ByVal h As Integer) As System.Windows.Forms.ComboBox
-        Dim dx2 As New System.Windows.Forms.ComboBox
-        dx2.Name = attributex.name & ":comboCont"
-        dx2.Width = w * currentZoomsize
-        dx2.Height = h
-        Dim axv As System.Windows.Forms.ListBox
-        axv = attributex.valueSet
+        Dim newControl As New System.Windows.Forms.ComboBox
+        newControl.Name = attributex.name & ":comboCont"
+        newControl.Width = w * currentZoomsize
+        newControl.Height = h
+        Dim valueSet As System.Windows.Forms.ListBox
+        valueSet = attributex.valueSet
         If attributex.locked Then
-            dx2.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+            newControl.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         End If
         Dim selectedValue As Integer
         selectedValue = 0
 
 
         Dim idx As Integer
-        For idx = 0 To axv.Items.Count - 1
-            dx2.Items.Add(Trim(axv.Items.Item(idx)))
+        For idx = 0 To valueSet.Items.Count - 1
+            newControl.Items.Add(Trim(valueSet.Items.Item(idx)))
             If attributex.values.Count > 0 Then
-                If UCase(axv.Items.Item(idx)) = UCase(attributex.values.Item(0)) Then
+                If UCase(valueSet.Items.Item(idx)) = UCase(attributex.values.Item(0)) Then
                     selectedValue = idx + 1
                 End If
             End If
         Next
-        dx2.SelectedIndex = selectedValue - 1
-        createChoiceCont = dx2
+        newControl.SelectedIndex = selectedValue - 1
+        createChoiceCont = newControl
 
     End Function
     Public Function createNoteButton(ByRef attributex As Classes.attribute, ByVal w As Integer, ByVal h As Integer) As System.Windows.Forms.Button
-        Dim dx2 As New System.Windows.Forms.Button
+        Dim newControl As New System.Windows.Forms.Button
 
-        dx2.Name = attributex.name & ":ElabButton"
-        dx2.Text = "Note:         " & attributex.elabText
+        newControl.Name = attributex.name & ":ElabButton"
+        newControl.Text = "Note:         " & attributex.elabText
 
-        dx2.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
-        dx2.Width = w * currentZoomsize
-        dx2.Height = h
-        createNoteButton = dx2
+        newControl.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        newControl.Width = w * currentZoomsize
+        newControl.Height = h
+        createNoteButton = newControl
     End Function
     Public Function createRefButton(ByRef attributex As Classes.attribute, ByVal w As Integer, ByVal h As Integer) As System.Windows.Forms.Button
-        Dim dx2 As New System.Windows.Forms.Button
+        Dim newControl As New System.Windows.Forms.Button
 
-        dx2.Name = attributex.name & ":RefButton"
-        dx2.Text = "Ref:          " & attributex.reference
-        dx2.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
-        dx2.Width = w * currentZoomsize
-        dx2.Height = h
-        createRefButton = dx2
+        newControl.Name = attributex.name & ":RefButton"
+        newControl.Text = "Ref:          " & attributex.reference
+        newControl.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        newControl.Width = w * currentZoomsize
+        newControl.Height = h
+        createRefButton = newControl
     End Function
     Public Function createCNFLabel(ByRef attributex As Classes.attribute, ByVal w As Integer, ByVal h As Integer) As System.Windows.Forms.Label
-        Dim dx2 As New System.Windows.Forms.Label
-        dx2.Text = "CNF"
-        dx2.Width = w * currentZoomsize
-        dx2.Height = h
-        dx2.Name = attributex.name & ":CNFLabel"
-        createCNFLabel = dx2
+        Dim newControl As New System.Windows.Forms.Label
+        newControl.Text = "CNF"
+        newControl.Width = w * currentZoomsize
+        newControl.Height = h
+        newControl.Name = attributex.name & ":CNFLabel"
+        createCNFLabel = newControl
     End Function
     Public Function createCNFCombo(ByRef attributex As Classes.attribute, ByVal w As Integer, ByVal h As Integer) As System.Windows.Forms.ComboBox
-        Dim dx2 As New System.Windows.Forms.ComboBox
-        dx2.Name = attributex.name & ":CNFCombo"
+        Dim newControl As New System.Windows.Forms.ComboBox
+        newControl.Name = attributex.name & ":CNFCombo"
         Dim m As Integer
         m = 100
         ' Fills 100 down to 10, 91 entries. Index 0 is 100, the default confidence.
         Do
-            dx2.Items.Add(m)
+            newControl.Items.Add(m)
             m = m - 1
         Loop While m >= 10
-        dx2.SelectedIndex = 0
-        dx2.Width = w * currentZoomsize
-        dx2.Height = h
-        createCNFCombo = dx2
+        newControl.SelectedIndex = 0
+        newControl.Width = w * currentZoomsize
+        newControl.Height = h
+        createCNFCombo = newControl
     End Function
     Public Sub setDisplayPosition(ByRef displayPanel As System.Windows.Forms.Panel, ByRef displayObject As Object, ByVal displayObjectType As Integer, ByRef top As Integer, ByRef left As Integer, Optional ByRef attributex As Classes.attribute = Nothing)
         'This sub positions a question/answer on the screen automatically.
